@@ -1,0 +1,39 @@
+Module Subs
+
+    Public _RunningBackupProfile As String
+    Public _DisplayType As DisplayMode = DisplayMode.EnableDisable
+    Public _DisplayAdvance As Boolean = False
+    Public _InformationIconType As ProfilesManagement.Enumerations.ProfileIcons = ProfilesManagement.Enumerations.ProfileIcons.ProfileHourClock
+    Public _BackupProfiles As New ProfilesManagement.Profiles.BackupProfileItems
+
+    Public Function GetNodeIcon(Profile As ProfilesManagement.Profiles.BackupProfileExposed) As ProfilesManagement.Enumerations.ProfileIcons
+
+        GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileOK
+        If Profile._ProfileOK = True Then
+            If Profile._ProfileEnabled = True Then GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileOK Else GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileNotEnable
+        Else
+            GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileNotOK
+        End If
+        ' Checked last, so a running profile shows the running icon even when it is disabled
+        ' or faulty.
+        If Profile._ProfileName = _RunningBackupProfile Then GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileRunning
+
+    End Function
+
+    Public Function CheckFileExist(ProfileName As String, Extension As String) As String
+
+        Dim AppPath As String
+        ' Outside advanced mode, the file system is never touched.
+        If _DisplayAdvance = False Then Return ""
+        AppPath = Application.StartupPath
+        ' Lowercasing first lets ".BAK" match too. Every ".bak" is replaced, so "Daily.BAK"
+        ' with ".log" gives "daily.log". A name without ".bak" is checked lowercased.
+        If System.IO.File.Exists(AppPath & "\Backups\" & ProfileName.ToLower.Replace(".bak", Extension).ToString) Then
+            CheckFileExist = ProfileName.ToLower.Replace(".bak", Extension).ToString
+        Else
+            CheckFileExist = ""
+        End If
+
+    End Function
+
+End Module

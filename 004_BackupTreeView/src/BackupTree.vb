@@ -150,7 +150,7 @@ Public Class BackupTree
 
             ' Profiles in Sync_Local_Destination mode go under "Other" whatever their frequency,
             ' because they do not run on the schedule.
-            If Profiles._AdvanceOptions.BackUpMode <> Enumerations.BackUpMode.Sync_Local_Destination Then
+            If Profiles._AdvanceOptions.BackUpMode <> Enumerations.BackUpMode.Live Then
                 BTree.Nodes(Profiles._Schedule.Frequency.ToString).Nodes.Add(Profiles._ProfileName.ToString, Profiles._ProfileName.ToString, GetNodeIcon(Profiles))
             Else
                 ' The lower-case "other" still finds the "Other" node, because TreeNodeCollection

@@ -318,7 +318,7 @@ Public Class BackupTreeView
                     Me.InformationIcon.Image = Me.BackupTreeIcons.Images(10)
                 Else
                     Me.Information.Text = spc + "Health Problem: " + cn.GetProfileProblem.ToString
-                    If cn.GetProfileProblem = ProfilesManagement.Enumerations.ProfileHealth.TimeConflict Then
+                    If cn.GetProfileProblem = ProfilesManagement.Enumerations.ProfileHealth.ProfileDateTimeConflict Then
                         ' _ProfileTimeConflict needs a "|" with a ":" after it. Example:
                         ' "x|name:Other.bak" gives "name:Other.bak" after the first split and
                         ' "Other.bak" after the second. Fewer separators throw IndexOutOfRange.

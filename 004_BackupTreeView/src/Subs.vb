@@ -3,20 +3,20 @@ Module Subs
     Public _RunningBackupProfile As String
     Public _DisplayType As DisplayMode = DisplayMode.EnableDisable
     Public _DisplayAdvance As Boolean = False
-    Public _InformationIconType As ProfilesManagement.Enumerations.ProfileIcons = ProfilesManagement.Enumerations.ProfileIcons.ProfileHourClock
+    Public _InformationIconType As ProfilesManagement.Enumerations.ProfileIcons = ProfilesManagement.Enumerations.ProfileIcons.TimedProfile
     Public _BackupProfiles As New ProfilesManagement.Profiles.BackupProfileItems
 
     Public Function GetNodeIcon(Profile As ProfilesManagement.Profiles.BackupProfileExposed) As ProfilesManagement.Enumerations.ProfileIcons
 
-        GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileOK
+        GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.Profile_OK
         If Profile._ProfileOK = True Then
-            If Profile._ProfileEnabled = True Then GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileOK Else GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileNotEnable
+            If Profile._ProfileEnabled = True Then GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.Profile_OK Else GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.Profile_Disabled
         Else
-            GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileNotOK
+            GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.Profile_Broken
         End If
         ' Checked last, so a running profile shows the running icon even when it is disabled
         ' or faulty.
-        If Profile._ProfileName = _RunningBackupProfile Then GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.ProfileRunning
+        If Profile._ProfileName = _RunningBackupProfile Then GetNodeIcon = ProfilesManagement.Enumerations.ProfileIcons.RunProfile
 
     End Function
 

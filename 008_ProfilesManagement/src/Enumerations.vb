@@ -172,6 +172,27 @@ Public Class Enumerations
         ''' Increment a global variable every time Log file is called
         ''' </summary>
         Counter = 10
+        Critical = 1
+        ERRORr = 1
+        ErrorEvent = 1
+        [Error] = 1
+        WarningEvent = 2
+        Info = 3
+        InfoEvent = 3
+        ImportatntInfoEvent = 3
+        Success = 3
+        Complete = 3
+        Normal = 3
+        General = 3
+        Folder = 4
+        File = 5
+        Action = 5
+        Debug = 6
+        ''' <summary>
+        ''' A percent for the progress bar, never logged.
+        ''' </summary>
+        ProgressBar = 7
+        WorkingBarValue = 7
     End Enum
 
     ''' <summary>

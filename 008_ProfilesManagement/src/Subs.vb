@@ -21,7 +21,7 @@ Module Subs
   ''' <para>When assembly is called the path will always be initiated and having that variable with that path</para>
   ''' <para>value means we can use absolute path for generic configuration file by default.</para>
   ''' </summary>
-  Public _ApplicationStartupPath As String = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase).ToLower.Replace("file:\", "")
+  Public _ApplicationStartupPath As String = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase).Replace("file:\", "").Replace("file:", "")
 
 #End Region
 

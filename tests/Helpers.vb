@@ -52,6 +52,38 @@ Public Module Helpers
         Return CType(Owner.GetType().GetField(Name, Flags).GetValue(Owner), T)
     End Function
 
+    ''' <summary>
+    ''' Writes each named file (a relative path) under Root with its name as content.
+    ''' </summary>
+    Public Function MakeTree(ByVal Root As String, ParamArray Files() As String) As String
+        For Each Name As String In Files
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Root, Name)))
+            File.WriteAllText(Path.Combine(Root, Name), Name)
+        Next
+        Directory.CreateDirectory(Root)
+        Return Root
+    End Function
+
+    ''' <summary>
+    ''' The files under Root as sorted relative paths joined by spaces.
+    ''' </summary>
+    Public Function ListTree(ByVal Root As String) As String
+        If Not Directory.Exists(Root) Then Return ""
+        Return String.Join(" ", Directory.GetFiles(Root, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(Root.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal))
+    End Function
+
+    ''' <summary>
+    ''' Waits until the condition holds, pumping messages, for at most ten seconds.
+    ''' </summary>
+    Public Function WaitFor(ByVal Condition As Func(Of Boolean)) As Boolean
+        Dim Until As Date = Now.AddSeconds(10)
+        Do Until Condition()
+            If Now > Until Then Return False
+            Pump(50)
+        Loop
+        Return True
+    End Function
+
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 100)
         Dim Until As Date = Now.AddMilliseconds(Milliseconds)
         Do
@@ -90,5 +122,47 @@ Public Class MessageBoxAnswers
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Watcher.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' A real FTP server (Debian's pyftpdlib) on 127.0.0.1 and a free port, sharing one folder.
+''' </summary>
+Public Class FtpServer
+    Implements IDisposable
+
+    Public ReadOnly Port As Integer
+    Public ReadOnly Root As String
+    Private ReadOnly Server As Process
+
+    Public Sub New(ByVal Root As String)
+        Me.Root = Root
+        Dim Probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Probe.Start()
+        Port = CType(Probe.LocalEndpoint, Net.IPEndPoint).Port
+        Probe.Stop()
+        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u user -P secret", Port, Root)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Server.BeginErrorReadLine()
+        For Attempt As Integer = 1 To 100
+            Try
+                Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                    Return
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Throw New TimeoutException("FTP server did not start")
+    End Sub
+
+    Public ReadOnly Property Address As String
+        Get
+            Return "127.0.0.1:" & Port
+        End Get
+    End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Server.HasExited Then Server.Kill()
+        Server.WaitForExit()
     End Sub
 End Class

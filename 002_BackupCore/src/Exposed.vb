@@ -26,8 +26,10 @@ Public Class Exposed
     ''' </summary>
     Public StopBackupProcess As Boolean = False
     Private ApplicationStartupPath As String = _
-                       Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).ToLower.Replace("file:\", "")
+                       Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).Replace("file:\", "").Replace("file:", "")
     Private Profile As ProfilesManagement.Profiles.BackupProfileExposed
+    Private RootBaseSource As String
+    Private RootBaseDestination As String
 
 
 #End Region
@@ -42,9 +44,9 @@ Public Class Exposed
 
         ' The source root is the parent of the source folder, so relative paths keep the source
         ' folder name. For source "D:\Data\Docs" the root is "D:\Data", and "\Docs\a.txt" maps to
-        ' "<destination>\Docs\a.txt". The source path must contain a backslash, or Substring(0,
-        ' -1) throws.
-        RootBaseSource = Profile._SourceFolder.Substring(0, Profile._SourceFolder.LastIndexOf("\"))
+        ' "<destination>\Docs\a.txt". The source path must contain a path separator, or
+        ' Substring(0, -1) throws.
+        RootBaseSource = Profile._SourceFolder.Substring(0, Profile._SourceFolder.LastIndexOfAny("\/".ToCharArray))
         RootBaseDestination = Profile._DestinationFolder
     End Sub
 
@@ -70,8 +72,8 @@ Public Class Exposed
             ShowShowBackupDetails()
 
             'Create detination folder if not existent
-            If (Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.MirrorBackup _
-                   Or ProfilesManagement.Enumerations.BackUpType.ZipBackup) Then
+            If (Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.DirectCopy _
+                   Or ProfilesManagement.Enumerations.BackUpType.ZIP) Then
                 ' Make Mirror = If the Destination folder does not exist create it else continue to next step of populating
                 If Not Directory.Exists(Profile._DestinationFolder) Then
                     Try
@@ -197,9 +199,9 @@ Public Class Exposed
             RaiseEvent BackupInProgress(True)
             Select Case Profile._Schedule.TypeOfBackup
                 ' Mirror and incremental backups run the same routine.
-                Case ProfilesManagement.Enumerations.BackUpType.IncrementalBackup, _
-                     ProfilesManagement.Enumerations.BackUpType.MirrorBackup : Results = DoIncrementalBackup()
-                Case ProfilesManagement.Enumerations.BackUpType.ZipBackup : Results = DoZipBackup()
+                Case ProfilesManagement.Enumerations.BackUpType.FTP, _
+                     ProfilesManagement.Enumerations.BackUpType.DirectCopy : Results = DoIncrementalBackup()
+                Case ProfilesManagement.Enumerations.BackUpType.ZIP : Results = DoZipBackup()
             End Select
             RaiseEvent BackupInProgress(False)
 
@@ -303,10 +305,10 @@ Public Class Exposed
         System.Windows.Forms.Application.DoEvents()
 
         ' Zip runs skip the last-scan comparison, so they add nothing to ObjectsDeleted.
-        If Not Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.ZipBackup Then
+        If Not Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.ZIP Then
             ' With no scan file, as on the first run, nothing is compared and nothing is marked
             ' deleted.
-            If File.Exists(ApplicationStartupPath & "\Backups\" & Profile._ProfileName.ToLower.Replace(".bak", ".scn")) Then
+            If File.Exists(ApplicationStartupPath & "\Backups\" & Profile._ProfileName.Replace(".bak", ".scn")) Then
                 RaiseEvent BackupEventAlert(" Analyzing Last Backup actions...", LogType.InfoEvent)
                 ReadLastBackupScan(Profile._ProfileName, BaseFolder)
                 System.Windows.Forms.Application.DoEvents()
@@ -342,7 +344,7 @@ Public Class Exposed
             ' gives "E:\Backup\Docs". The scan written next then describes what the destination
             ' already holds, and the DoBackup below compares the source against that scan.
             BaseFolder.ReadSourceStructure( _
-                          Profile._DestinationFolder & Profile._SourceFolder.Substring(Profile._SourceFolder.LastIndexOf("\")), _
+                          Profile._DestinationFolder & Profile._SourceFolder.Substring(Profile._SourceFolder.LastIndexOfAny("\/".ToCharArray)), _
                           Profile._DestinationFolder, Profile)
 
             ' ---[ Write a new Backup Scan for selected Destination ]--- 
@@ -374,7 +376,7 @@ Public Class Exposed
 
         Dim fileReader As Integer
         fileReader = FreeFile()
-        FileOpen(fileReader, ApplicationStartupPath & "\Backups\" & ProfileName.ToLower.Replace(".bak", ".scn"), OpenMode.Input, OpenAccess.Read, OpenShare.Default)
+        FileOpen(fileReader, ApplicationStartupPath & "\Backups\" & ProfileName.Replace(".bak", ".scn"), OpenMode.Input, OpenAccess.Read, OpenShare.Default)
 
         Dim ConStr As New StringBuilder
         ConStr.Append(LineInput(fileReader))

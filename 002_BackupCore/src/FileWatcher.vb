@@ -24,6 +24,24 @@ Public Class FileWatcher
         IncludeSubDir = IncSubFldr
     End Sub
 
+    ''' <summary>
+    ''' Starts mirroring the watched folder onto the paired one, with this class's Filter and
+    ''' IncludeSubDir. The watcher is kept in SyncFolders under the watched path.
+    ''' </summary>
+    Public Sub ActivateSyncPath(ByVal Path As String, ByVal PairedPath As String, ByVal FolderType As ActiveFolder.ActiveFolderType)
+        If SyncFolders.ContainsPath(Path) Then Exit Sub
+        Dim ActivePath As New ActiveFolder(Path, PairedPath, FolderType)
+        ActivePath.Folder = New FileSystemWatcher(Path, Filter)
+        ActivePath.Folder.IncludeSubdirectories = IncludeSubDir
+        AddHandler ActivePath.Folder.Created, AddressOf FileSystemWatcherCreated
+        AddHandler ActivePath.Folder.Deleted, AddressOf FileSystemWatcherDeleted
+        AddHandler ActivePath.Folder.Changed, AddressOf FileSystemWatcherUpdated
+        AddHandler ActivePath.Folder.Renamed, AddressOf FileSystemWatcherRenamed
+        SyncFolders.add(Path, ActivePath)
+        ActivePath.Folder.EnableRaisingEvents = True
+        RaiseEvent BackupEventAlert("Live Sync folder Activated sucessfully (monitor on)" & Path, ProfilesManagement.Enumerations.LogType.Normal)
+    End Sub
+
     Public Sub DeActivateSyncPath(ByVal Path As String)
         If SyncFolders.ContainsPath(Path) = False Then Exit Sub
         Dim ActivePath As ActiveFolder = SyncFolders.GetFolder(Path)

@@ -138,9 +138,7 @@ Public Class FolderItem
     ''' then the object was created in this backup, else the object was partially copied in the last backup
     ''' </remarks>
     Public Sub FixParentFlagState(ByVal FoldersInLastBackup As ArrayList)
-        ' Subfolders are fixed first, so their status is final before this folder reads it. The
-        ' checks below run inside this loop: they repeat once per subfolder, and a folder with no
-        ' subfolders skips them.
+        ' Subfolders are fixed first, so their status is final before this folder reads it.
         For Each Fitem As DictionaryEntry In FolderList
             Fitem.Value.FixParentFlagState(FoldersInLastBackup)
             ' An empty subfolder created in this run marks this folder Updated.
@@ -150,30 +148,30 @@ Public Class FolderItem
                 FolderObject.ObjectStatus = BackupObjectStatus.Updated
                 RaiseEvent FolderStatusChanged(FolderObject.ObjectStatus)
             End If
-            For Each FileEntry As DictionaryEntry In FileList
-                If FileEntry.Value.FileObject.ObjectStatus = BackupObjectStatus.Created Then
-                    ' Uses ArrayList.Contains, an exact string comparison. The folder is Updated
-                    ' if the last backup already had it, otherwise Created.
-                    If FoldersInLastBackup.Contains(FolderObject.ObjectRelativePath) Then
-                        FolderObject.ObjectStatus = BackupObjectStatus.Updated
-                    Else
-                        FolderObject.ObjectStatus = BackupObjectStatus.Created
-                    End If
-                    FolderObject.LastTimeWrittenDate = FileEntry.Value.FileObject.LastTimeWrittenDate
-                    RaiseEvent FolderStatusChanged(FolderObject.ObjectStatus)
+        Next
+        For Each FileEntry As DictionaryEntry In FileList
+            If FileEntry.Value.FileObject.ObjectStatus = BackupObjectStatus.Created Then
+                ' Uses ArrayList.Contains, an exact string comparison. The folder is Updated
+                ' if the last backup already had it, otherwise Created.
+                If FoldersInLastBackup.Contains(FolderObject.ObjectRelativePath) Then
+                    FolderObject.ObjectStatus = BackupObjectStatus.Updated
+                Else
+                    FolderObject.ObjectStatus = BackupObjectStatus.Created
                 End If
-            Next
-            For Each SubEntry As DictionaryEntry In FolderList
-                If SubEntry.Value.FolderObject.ObjectStatus = BackupObjectStatus.Created Then
-                    If FoldersInLastBackup.Contains(FolderObject.ObjectRelativePath) Then
-                        FolderObject.ObjectStatus = BackupObjectStatus.Updated
-                    Else
-                        FolderObject.ObjectStatus = BackupObjectStatus.Created
-                    End If
-                    FolderObject.LastTimeWrittenDate = SubEntry.Value.FolderObject.LastTimeWrittenDate
-                    RaiseEvent FolderStatusChanged(FolderObject.ObjectStatus)
+                FolderObject.LastTimeWrittenDate = FileEntry.Value.FileObject.LastTimeWrittenDate
+                RaiseEvent FolderStatusChanged(FolderObject.ObjectStatus)
+            End If
+        Next
+        For Each SubEntry As DictionaryEntry In FolderList
+            If SubEntry.Value.FolderObject.ObjectStatus = BackupObjectStatus.Created Then
+                If FoldersInLastBackup.Contains(FolderObject.ObjectRelativePath) Then
+                    FolderObject.ObjectStatus = BackupObjectStatus.Updated
+                Else
+                    FolderObject.ObjectStatus = BackupObjectStatus.Created
                 End If
-            Next
+                FolderObject.LastTimeWrittenDate = SubEntry.Value.FolderObject.LastTimeWrittenDate
+                RaiseEvent FolderStatusChanged(FolderObject.ObjectStatus)
+            End If
         Next
     End Sub
 

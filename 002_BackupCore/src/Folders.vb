@@ -65,7 +65,7 @@ Public Class Folders
         Dim ParentFolderSrc As String = GetParentFolderSource(TargetPath)
         ' The result keeps the root folder's own name. Root "C:\Src" with "C:\Src\a.txt" gives
         ' "\Src\a.txt".
-        Return TargetPath.Replace(ParentFolderSrc.Substring(0, ParentFolderSrc.LastIndexOf("\")), "")
+        Return TargetPath.Replace(ParentFolderSrc.Substring(0, ParentFolderSrc.LastIndexOfAny("\/".ToCharArray)), "")
     End Function
 
     Public Function GetFolderType(ByVal Target As String) As String

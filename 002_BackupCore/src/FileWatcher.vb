@@ -28,11 +28,43 @@ Public Class FileWatcher
     ''' Starts mirroring the watched folder onto the paired one, with this class's Filter and
     ''' IncludeSubDir. The watcher is kept in SyncFolders under the watched path.
     ''' </summary>
+    ''' <summary>
+    ''' Hands the watchers' events to the handlers one at a time, in the order they come, as
+    ''' the handlers expect: a runtime that raises each event on its own thread would otherwise
+    ''' find FileWatcherBusy set and drop events that come together, such as the two of a rename.
+    ''' </summary>
+    Private Class SerialEvents
+        Implements System.ComponentModel.ISynchronizeInvoke
+
+        Public Function BeginInvoke(ByVal method As [Delegate], ByVal args() As Object) As IAsyncResult Implements System.ComponentModel.ISynchronizeInvoke.BeginInvoke
+            Invoke(method, args)
+            Return Nothing
+        End Function
+
+        Public Function EndInvoke(ByVal result As IAsyncResult) As Object Implements System.ComponentModel.ISynchronizeInvoke.EndInvoke
+            Return Nothing
+        End Function
+
+        Public Function Invoke(ByVal method As [Delegate], ByVal args() As Object) As Object Implements System.ComponentModel.ISynchronizeInvoke.Invoke
+            SyncLock Me
+                Return method.DynamicInvoke(args)
+            End SyncLock
+        End Function
+
+        Public ReadOnly Property InvokeRequired As Boolean Implements System.ComponentModel.ISynchronizeInvoke.InvokeRequired
+            Get
+                Return True
+            End Get
+        End Property
+    End Class
+    Private OneEventAtATime As New SerialEvents
+
     Public Sub ActivateSyncPath(ByVal Path As String, ByVal PairedPath As String, ByVal FolderType As ActiveFolder.ActiveFolderType)
         If SyncFolders.ContainsPath(Path) Then Exit Sub
         Dim ActivePath As New ActiveFolder(Path, PairedPath, FolderType)
         ActivePath.Folder = New FileSystemWatcher(Path, Filter)
         ActivePath.Folder.IncludeSubdirectories = IncludeSubDir
+        ActivePath.Folder.SynchronizingObject = OneEventAtATime
         AddHandler ActivePath.Folder.Created, AddressOf FileSystemWatcherCreated
         AddHandler ActivePath.Folder.Deleted, AddressOf FileSystemWatcherDeleted
         AddHandler ActivePath.Folder.Changed, AddressOf FileSystemWatcherUpdated

@@ -48,14 +48,14 @@ Public Class BackupResults
 
 
             Select Case profile._Schedule.TypeOfBackup
-                Case Enumerations.BackUpType.RestoreV2hFtp
+                Case Enumerations.BackUpType.FTP
                     LoadNodeTreeFTP("/")
                     TreeGrid.Nodes(0).Expand()
-                Case Enumerations.BackUpType.RestoreV2hHD
-                    ' The Substring keeps the backslash. For example, a source of C:\Data\Docs
+                Case Enumerations.BackUpType.DirectCopy
+                    ' The Substring keeps the path separator. For example, a source of C:\Data\Docs
                     ' contributes \Docs, which is appended after the destination folder and a
                     ' backslash.
-                    LoadStructure(profile._DestinationFolder & "\" & profile._SourceFolder.Substring(profile._SourceFolder.LastIndexOf("\")))
+                    LoadStructure(profile._DestinationFolder & "\" & profile._SourceFolder.Substring(profile._SourceFolder.LastIndexOfAny("\/".ToCharArray)))
                     TreeGrid.Nodes(0).Expand()
             End Select
 
@@ -251,10 +251,10 @@ Public Class BackupResults
             ' Children are loaded only for these two backup types. For any other type the node is
             ' left empty but is still recorded as loaded.
             Select Case profile._Schedule.TypeOfBackup
-                Case Enumerations.BackUpType.RestoreV2hFtp
+                Case Enumerations.BackUpType.FTP
                     Console.WriteLine(e.Node.Tag & "/", e.Node)
                     LoadNodeTreeFTP(e.Node.Tag, e.Node)
-                Case Enumerations.BackUpType.RestoreV2hHD
+                Case Enumerations.BackUpType.DirectCopy
                     LoadStructure(e.Node.Tag, e.Node)
             End Select
             Nodes.Add(e.Node.Tag, e.Node)

@@ -100,12 +100,12 @@ Public Class ExtractIcon
     ''' <summary>
     ''' Swaps the destination root plus the source's last folder for the source path. With
     ''' SrcBasePath "C:\Data\Docs" and DstRootPath "D:\Bak", "D:\Bak\Docs\x.txt" becomes
-    ''' "C:\Data\Docs\x.txt". SrcBasePath must contain a backslash, otherwise Substring(-1) throws.
+    ''' "C:\Data\Docs\x.txt". SrcBasePath must contain a path separator, otherwise Substring(-1) throws.
     ''' </summary>
     Public Function GetHDicon(ByVal FTPpath As String, ByVal SrcBasePath As String, ByVal DstRootPath As String, ByVal IsFolder As Boolean) As Bitmap
         Dim TargetPath As String
         Dim protoBmp As Bitmap
-        TargetPath = FTPpath.Replace(DstRootPath & SrcBasePath.Substring(SrcBasePath.LastIndexOf("\")), SrcBasePath)
+        TargetPath = FTPpath.Replace(DstRootPath & SrcBasePath.Substring(SrcBasePath.LastIndexOfAny("\/".ToCharArray)), SrcBasePath)
         If IsFolder Then
             If Directory.Exists(TargetPath) Then
                 protoBmp = GetIcon(TargetPath, IconSize.Small_16x16)

@@ -5,6 +5,8 @@ Imports System.IO
 Imports System.ComponentModel
 
 
+Public Delegate Sub BackupEventAlertEventHandler(ByVal Message As String, ByVal ErrorType As ProfilesManagement.Enumerations.LogType)
+
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ConfigurationUI
     Inherits System.Windows.Forms.UserControl

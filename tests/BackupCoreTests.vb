@@ -6,18 +6,6 @@ Imports ProfilesManagement.Profiles
 Public Class BackupCoreTests
 
     ''' <summary>
-    ''' Saves a profile into Backups and loads it back, as MainScreen holds its profiles.
-    ''' </summary>
-    Private Shared Function SavedProfile(ByVal Name As String, ByVal Type As Enumerations.BackUpType, ByVal Source As String, ByVal Destination As String, Optional ByVal Setup As Action(Of BackupProfileExposed) = Nothing) As BackupProfileExposed
-        Dim Profile As New BackupProfileExposed With {._ProfileName = Name, ._SourceFolder = Source, ._DestinationFolder = Destination, ._ZIPtargetFile = "", ._ProfileEnabled = True,
-            ._FTPdata = New Enumerations.FTPdetails,
-            ._Schedule = New BackupProfileSchedule With {.TypeOfBackup = Type, .Frequency = Enumerations.BackUpFrequency.Daily, .Time = "3:00 AM", .Repetitions = "1"}}
-        If Setup IsNot Nothing Then Setup(Profile)
-        Assert.True(CBool(Profile.SaveProfile))
-        Return New BackupProfileExposed(Name & ".bak")
-    End Function
-
-    ''' <summary>
     ''' Runs a backup as MainScreen does, and gives the relative paths of the files it moved.
     ''' </summary>
     Private Shared Function RunBackup(ByVal Profile As BackupProfileExposed, Optional ByVal Messages As List(Of String) = Nothing) As String
@@ -39,8 +27,8 @@ Public Class BackupCoreTests
     Public Sub DirectCopyCopiesTheTreeThenOnlyWhatChangedAndPrunesWithDeleteOptions()
         Dim Scratch As String = FreshFolders()
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "b.txt", "sub/c.txt", "old/d.txt")
-        Dim Keep As BackupProfileExposed = SavedProfile("keep", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "keep")).FullName)
-        Dim Prune As BackupProfileExposed = SavedProfile("prune", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "prune")).FullName,
+        Dim Keep As BackupProfileExposed = WriteProfile("keep", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "keep")).FullName)
+        Dim Prune As BackupProfileExposed = WriteProfile("prune", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "prune")).FullName,
                                                          Sub(p)
                                                              p._AdvanceOptions.DeleteFilesFromDestination = True
                                                              p._AdvanceOptions.DeleteFoldersFromDestination = True
@@ -74,9 +62,9 @@ Public Class BackupCoreTests
     Public Sub FiltersCopyOnlyTheFilesInsideOrOutsideTheList()
         Dim Scratch As String = FreshFolders()
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "b.doc", "sub/c.TXT", "sub/d.jpg")
-        Dim Inside As BackupProfileExposed = SavedProfile("inside", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "in")).FullName,
+        Dim Inside As BackupProfileExposed = WriteProfile("inside", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "in")).FullName,
                                                           Sub(p) p._AdvanceOptions.LoadFilters("*.txt, *.doc"))
-        Dim Outside As BackupProfileExposed = SavedProfile("outside", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "out")).FullName,
+        Dim Outside As BackupProfileExposed = WriteProfile("outside", Enumerations.BackUpType.DirectCopy, Source, Directory.CreateDirectory(Path.Combine(Scratch, "out")).FullName,
                                                            Sub(p)
                                                                p._AdvanceOptions.LoadFilters("*.txt, *.doc")
                                                                p._AdvanceOptions.IncludeEverythingInsideTheList = False
@@ -92,7 +80,7 @@ Public Class BackupCoreTests
         Dim Scratch As String = FreshFolders()
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "sub/b.txt")
         Dim Destination As String = Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName
-        Dim Profile As BackupProfileExposed = SavedProfile("secret", Enumerations.BackUpType.DirectCopy, Source, Destination, Sub(p) p._AdvanceOptions.EncriptionEnabled = True)
+        Dim Profile As BackupProfileExposed = WriteProfile("secret", Enumerations.BackUpType.DirectCopy, Source, Destination, Sub(p) p._AdvanceOptions.EncriptionEnabled = True)
 
         RunBackup(Profile)
         Assert.Equal("a.txt.enc sub/b.txt.enc", ListTree(Path.Combine(Destination, "src")))
@@ -113,7 +101,7 @@ Public Class BackupCoreTests
         Dim Scratch As String = FreshFolders()
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "b.txt", "sub/c.txt", "sub/deep/d.txt")
         Dim Destination As String = Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName
-        Dim Profile As BackupProfileExposed = SavedProfile("plain", Enumerations.BackUpType.DirectCopy, Source, Destination)
+        Dim Profile As BackupProfileExposed = WriteProfile("plain", Enumerations.BackUpType.DirectCopy, Source, Destination)
         RunBackup(Profile)
         Directory.Delete(Source, True)
         Directory.CreateDirectory(Source)
@@ -130,7 +118,7 @@ Public Class BackupCoreTests
         Dim Scratch As String = FreshFolders()
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "sub/b.txt")
         Dim Destination As String = Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName
-        Dim Profile As BackupProfileExposed = SavedProfile("zipped", Enumerations.BackUpType.ZIP, Source, Destination, Sub(p) p._ZIPtargetFile = "backup.zip")
+        Dim Profile As BackupProfileExposed = WriteProfile("zipped", Enumerations.BackUpType.ZIP, Source, Destination, Sub(p) p._ZIPtargetFile = "backup.zip")
 
         Assert.True(New Exposed(Profile).DoBackup())
         Using Package As Compression.ZipArchive = Compression.ZipFile.OpenRead(Path.Combine(Destination, "backup.zip"))
@@ -152,7 +140,7 @@ Public Class BackupCoreTests
         Dim Root As String = Directory.CreateDirectory(Path.Combine(Scratch, "ftp")).FullName
         Dim Profile As BackupProfileExposed
         Using Server As New FtpServer(Root)
-            Profile = SavedProfile("remote", Enumerations.BackUpType.FTP, Source, Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName,
+            Profile = WriteProfile("remote", Enumerations.BackUpType.FTP, Source, Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName,
                                    Sub(p) p._FTPdata = New Enumerations.FTPdetails With {.FTPaddress = Server.Address, .FTPuser = "user", .FTPpassword = "secret"})
             Assert.Equal("/src/a.txt /src/sub/b.txt", RunBackup(Profile))
             Assert.Equal("a.txt sub/b.txt", ListTree(Path.Combine(Root, "src")))
@@ -181,7 +169,7 @@ Public Class BackupCoreTests
         MakeTree(Path.Combine(Destination, "src"), "same.txt", "newer.txt")
         File.SetLastWriteTime(Path.Combine(Destination, "src", "same.txt"), File.GetLastWriteTime(Path.Combine(Source, "same.txt")))
         File.SetLastWriteTime(Path.Combine(Destination, "src", "newer.txt"), Now.AddDays(-1))
-        Dim Profile As BackupProfileExposed = SavedProfile("resync", Enumerations.BackUpType.DirectCopy, Source, Destination)
+        Dim Profile As BackupProfileExposed = WriteProfile("resync", Enumerations.BackUpType.DirectCopy, Source, Destination)
 
         Dim Engine As New Exposed(Profile)
         Using Boxes As New MessageBoxAnswers

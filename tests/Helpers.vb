@@ -12,11 +12,13 @@ Public Module Helpers
     Public ReadOnly BackupsFolder As String = Path.Combine(AppFolder, "Backups")
 
     ''' <summary>
-    ''' Empties Backups and gives a new, empty scratch folder for the test.
+    ''' Empties Backups, removes the general settings as on a new install, and gives a new,
+    ''' empty scratch folder for the test.
     ''' </summary>
     Public Function FreshFolders() As String
         If Directory.Exists(BackupsFolder) Then Directory.Delete(BackupsFolder, True)
         Directory.CreateDirectory(BackupsFolder)
+        File.Delete(Path.Combine(AppFolder, "GeneralConfiguration.dll"))
         Dim Scratch As String = Path.Combine(Path.GetTempPath(), "abs-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Scratch)
         Return Scratch
@@ -35,8 +37,9 @@ Public Module Helpers
     Public Function Invoke(ByVal Target As Object, ByVal Member As String, ParamArray Args() As Object) As Object
         Dim Type As Type = Target.GetType()
         Do
-            Dim Method As MethodInfo = Type.GetMethod(Member, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Array.ConvertAll(Args, Function(a) a.GetType()), Nothing)
-            If Method IsNot Nothing Then Return Method.Invoke(Target, Args)
+            For Each Method As MethodInfo In Type.GetMethods(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                If Method.Name = Member AndAlso Method.GetParameters().Length = Args.Length Then Return Method.Invoke(Target, Args)
+            Next
             Type = Type.BaseType
         Loop While Type IsNot Nothing
         Throw New MissingMethodException(Target.GetType().Name, Member)
@@ -84,6 +87,65 @@ Public Module Helpers
         Return True
     End Function
 
+    ''' <summary>
+    ''' Starts the program through its own Sub Main and, once its main window shows, runs Steps
+    ''' inside its message loop; then ends it with the tray menu's Exit, as a user would.
+    ''' </summary>
+    Public Sub RunProgram(ByVal Steps As Action(Of ABS.MainScreen, MessageBoxAnswers))
+        Dim Failure As Exception = Nothing
+        ' A new process starts with new module state: the pop-up and the update log.
+        Dim ProgramState As Type = GetType(ABS.MainScreen).Assembly.GetType("ABS.Subs")
+        For Each Name As String In {"_MovingSign", "LiveUpdate"}
+            Dim Field As PropertyInfo = ProgramState.GetProperty(Name, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+            Field.SetValue(Nothing, Activator.CreateInstance(Field.PropertyType))
+        Next
+        Dim Starter As New Timer With {.Interval = 100}
+        Using Boxes As New MessageBoxAnswers
+            AddHandler Starter.Tick,
+                Sub()
+                    Dim Program As ABS.MainScreen = Application.OpenForms.OfType(Of ABS.MainScreen).FirstOrDefault(Function(f) f.Visible)
+                    If Program Is Nothing OrElse Not Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled Then Return
+                    Starter.Stop()
+                    Try
+                        Steps(Program, Boxes)
+                    Catch ex As Exception
+                        Failure = ex
+                    End Try
+                    ' The process would end with the program; here its minute timer is stopped.
+                    Member(Of ABS.Timer)(Program, "_WatchDogTime").StopTimer()
+                    If Not Program.IsDisposed Then Member(Of MenuItem)(Program, "Mnu_Exit").PerformClick()
+                End Sub
+            Starter.Start()
+            ABS.MainScreen.Main()
+            Starter.Dispose()
+        End Using
+        If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
+    End Sub
+
+    ''' <summary>
+    ''' Saves an enabled profile into Backups, daily at 3:00 AM unless Setup says otherwise, and
+    ''' loads it back as the program holds its profiles.
+    ''' </summary>
+    Public Function WriteProfile(ByVal Name As String, ByVal Type As ProfilesManagement.Enumerations.BackUpType, ByVal Source As String, ByVal Destination As String, Optional ByVal Setup As Action(Of ProfilesManagement.Profiles.BackupProfileExposed) = Nothing) As ProfilesManagement.Profiles.BackupProfileExposed
+        Dim Profile As New ProfilesManagement.Profiles.BackupProfileExposed With {._ProfileName = Name, ._SourceFolder = Source, ._DestinationFolder = Destination, ._ZIPtargetFile = "", ._ProfileEnabled = True,
+            ._FTPdata = New ProfilesManagement.Enumerations.FTPdetails,
+            ._Schedule = New ProfilesManagement.Profiles.BackupProfileSchedule With {.TypeOfBackup = Type, .Frequency = ProfilesManagement.Enumerations.BackUpFrequency.Daily, .Time = "3:00 AM", .Repetitions = "1"}}
+        If Setup IsNot Nothing Then Setup(Profile)
+        Assert.True(CBool(Profile.SaveProfile))
+        Return New ProfilesManagement.Profiles.BackupProfileExposed(Name & ".bak")
+    End Function
+
+    ''' <summary>
+    ''' Right-clicks a node of the program's profile tree, which selects it for the tree menu.
+    ''' </summary>
+    Public Function RightClick(ByVal Program As Control, ByVal NodeText As String) As TreeNode
+        Dim Tree As TreeView = Find(Of TreeView)(Program, "BackupTree")
+        Tree.ExpandAll()
+        Dim Node As TreeNode = Tree.Nodes.Find(NodeText, True)(0)
+        Invoke(Tree, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, Node.Bounds.X + 5, Node.Bounds.Y + 5, 0))
+        Return Node
+    End Function
+
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 100)
         Dim Until As Date = Now.AddMilliseconds(Milliseconds)
         Do
@@ -95,7 +157,8 @@ End Module
 
 ''' <summary>
 ''' Answers the message boxes that the program opens, as a user would click their buttons, and
-''' keeps their texts.
+''' keeps their texts. Queued answers are button captions; with none queued the first button is
+''' clicked.
 ''' </summary>
 Public Class MessageBoxAnswers
     Implements IDisposable
@@ -105,6 +168,10 @@ Public Class MessageBoxAnswers
     Private WithEvents Watcher As New Timer With {.Interval = 50, .Enabled = True}
 
     Public Sub New(ParamArray Answers() As String)
+        Enqueue(Answers)
+    End Sub
+
+    Public Sub Enqueue(ParamArray Answers() As String)
         For Each Answer As String In Answers
             Me.Answers.Enqueue(Answer)
         Next
@@ -113,10 +180,12 @@ Public Class MessageBoxAnswers
     Private Sub Watcher_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watcher.Tick
         For Each Box As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Box.GetType().Name <> "MessageBoxForm" OrElse Not Box.Visible Then Continue For
-            Texts.Add(CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Box)))
-            Dim Answer As String = If(Answers.Count > 0, Answers.Dequeue(), "OK")
-            Dim Buttons As Button() = CType(Box.GetType().GetField("buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Box), Button())
-            Buttons.First(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = Answer).PerformClick()
+            Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
+            Dim Answer As String = If(Answers.Count > 0, Answers.Dequeue(), "")
+            Dim Buttons As Button() = CType(Box.GetType().GetField("buttons", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box), Button()).Where(Function(b) b IsNot Nothing).ToArray()
+            Dim Pick As Button = Buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
+            If Pick Is Nothing Then Pick = Buttons.First()
+            Pick.PerformClick()
         Next
     End Sub
 

@@ -2,6 +2,7 @@
 ''' Members start at 1, so a zero (default) MainScreenMode matches no named state.
 ''' </summary>
 Public Class Enumerations
+    Inherits ProfilesManagement.Enumerations
     Public Enum MainScreenMode
         Resting = 1
         Working = 2
@@ -9,10 +10,10 @@ Public Class Enumerations
         PrepareToRest = 4
         SystemError = 5
         SystemWarning = 6
-        ftp = 7
-        directcopy = 8
-        zip = 9
-        live = 10
+        WorkingFTP = 7
+        WorkingSync = 8
+        WorkingZip = 9
+        Live_Update = 10
         Paused = 11
         Resumed = 12
         Internet = 13

@@ -275,9 +275,9 @@ Partial Class MainScreen
         Me.BackupTreeView.ColapseDisabledProfiles = True
         Me.BackupTreeView.DisplayAdvance = True
         Me.BackupTreeView.DisplayIcon = True
-        Me.BackupTreeView.DisplayIconType = ProfilesManagement.Enumerations.ProfileIcons.Internal
+        Me.BackupTreeView.DisplayIconType = ProfilesManagement.Enumerations.ProfileIcons.TimedProfile
         Me.BackupTreeView.DisplayInformation = True
-        Me.BackupTreeView.DisplayType = Global.BackupTreeView.BackupTreeView.DisplayMode.expand
+        Me.BackupTreeView.DisplayType = Global.BackupTreeView.BackupTreeView.DisplayMode.EnableDisable
         Me.BackupTreeView.Location = New System.Drawing.Point(7, 30)
         Me.BackupTreeView.Name = "BackupTreeView"
         Me.BackupTreeView.Size = New System.Drawing.Size(210, 193)

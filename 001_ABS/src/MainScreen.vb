@@ -448,8 +448,8 @@ Public Class MainScreen
     End Sub
     ''' <summary>
     ''' The second path is the destination plus the source's last folder: source "C:\Data\Docs" with
-    ''' destination "E:\Backup" gives "E:\Backup\Docs". A source without '\' or an unknown profile
-    ''' throws here and is only logged at debug level.
+    ''' destination "E:\Backup" gives "E:\Backup\Docs". A source without a path separator or an
+    ''' unknown profile throws here and is only logged at debug level.
     ''' </summary>
     Private Sub ProcessActiveSync(ByVal Profile As String)
 
@@ -457,7 +457,7 @@ Public Class MainScreen
         Dim TempProf As BackupProfileExposed = _BackupProfiles.GetProfile(Profile)
         Try
             SyncPath1 = TempProf._SourceFolder
-            SyncPath2 = TempProf._DestinationFolder & SyncPath1.Substring(SyncPath1.LastIndexOf("\"))
+            SyncPath2 = TempProf._DestinationFolder & SyncPath1.Substring(SyncPath1.LastIndexOfAny("\/".ToCharArray))
         Catch
             LogIt("Profile: " & Profile & " have invalid Src or Dst path", LogType.Debug)
             Exit Sub
@@ -472,13 +472,13 @@ Public Class MainScreen
         Select Case TempProf._Schedule.TypeOfBackup
             ' Bidirectional sync registers both directions; restore watches only the backup side,
             ' and sync only the source side.
-            Case BackUpType.REALTIMEBIDIRECTIONALSYNC
-                Sync.ActivateSyncPath(SyncPath1, SyncPath2, ActiveFolder.ActiveFolderType.BackupFolder)
-                Sync.ActivateSyncPath(SyncPath2, SyncPath1, ActiveFolder.ActiveFolderType.SourceFolder)
-            Case BackUpType.REALTIMERESTORE
-                Sync.ActivateSyncPath(SyncPath2, SyncPath1, ActiveFolder.ActiveFolderType.SourceFolder)
-            Case BackUpType.REALTIMESYNC
-                Sync.ActivateSyncPath(SyncPath1, SyncPath2, ActiveFolder.ActiveFolderType.BackupFolder)
+            Case BackUpType.SyncBothWays
+                Sync.ActivateSyncPath(SyncPath1, SyncPath2, ActiveFolder.ActiveFolderType.Source)
+                Sync.ActivateSyncPath(SyncPath2, SyncPath1, ActiveFolder.ActiveFolderType.Destination)
+            Case BackUpType.SyncOnlyDestination
+                Sync.ActivateSyncPath(SyncPath2, SyncPath1, ActiveFolder.ActiveFolderType.Destination)
+            Case BackUpType.SyncOnlySource
+                Sync.ActivateSyncPath(SyncPath1, SyncPath2, ActiveFolder.ActiveFolderType.Source)
         End Select
     End Sub
 
@@ -845,7 +845,7 @@ Public Class MainScreen
     End Sub
 
     Private Sub AdjustLogFileControl(ByVal BoxState As CustomGroupBox.GroupBoxState) Handles BoxLogFile.GroupBoxSizeChanged
-        If BoxState = CustomGroupBox.GroupBoxState.Maximized Then
+        If BoxState = CustomGroupBox.GroupBoxState.Expanded Then
             LogFileDetailLevel.Left = 186
             ' Anchoring to the bottom only while maximized lets the expanded log grow with the
             ' form while the collapsed title bar keeps its height.
@@ -861,7 +861,7 @@ Public Class MainScreen
 
     Private Sub AcknoledgeWarnings(ByVal ItemClicked As CustomGroupBox.TitleControl) Handles BoxLogFile.TitleClicked
         Dim response As MsgBoxResult
-        If ItemClicked = CustomGroupBox.TitleControl.GroupBoxImage Then
+        If ItemClicked = CustomGroupBox.TitleControl.GroupImage Then
             If ScreenMode = MainScreenMode.Resting Then Exit Sub
             response = MsgBox("Do you want to clear the Events Notifications?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "Notification Acknoledge")
             If response = MsgBoxResult.Yes Then ScreenMode = MainScreenMode.Resting
@@ -873,7 +873,7 @@ Public Class MainScreen
 
     Private Sub BackupBadgeIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackupIcon.Click
 
-        Call AcknoledgeWarnings(CustomGroupBox.TitleControl.GroupBoxImage)
+        Call AcknoledgeWarnings(CustomGroupBox.TitleControl.GroupImage)
 
     End Sub
 
@@ -1000,7 +1000,7 @@ Public Class MainScreen
     ''' banner appears only for profiles that ask before syncing.
     ''' </summary>
     Private Sub Analyzing(ByVal Status As BackupCore.Exposed.ProcessStatus)
-        If Status = BackupCore.Exposed.ProcessStatus.Starting Then
+        If Status = BackupCore.Exposed.ProcessStatus.Started Then
             Waiting.Visible = True
             Application.DoEvents()
         Else
@@ -1028,7 +1028,7 @@ Public Class MainScreen
     Private Sub RunProfile(ByVal ProfileToRun As String)
 
         ScreenMode = MainScreenMode.PrepareToWork
-        _BackupProfiles.GetProfile(ProfileToRun)._ProfileTimeStatus = ProfileTimerStatus.Processing_Backup
+        _BackupProfiles.GetProfile(ProfileToRun)._ProfileTimeStatus = ProfileTimerStatus.Working
         ' Log timestamps use the profile's date format during the run and return to the general
         ' format afterwards.
         _CurrentDateFormat = _BackupProfiles.GetProfile(ProfileToRun)._NonUIsupported.LogDateFormat
@@ -1055,7 +1055,7 @@ Public Class MainScreen
         ' that empties ActiveRunningProfileLog.
         WriteProfileActivityLog(ActiveRunningProfileLog, ProfileToRun)
         _CurrentDateFormat = _MainScreenConf.GeneralDateFormat
-        _BackupProfiles.GetProfile(ProfileToRun)._ProfileTimeStatus = ProfileTimerStatus.Idle
+        _BackupProfiles.GetProfile(ProfileToRun)._ProfileTimeStatus = ProfileTimerStatus.Resting
         ' PrepareToRest restores layout and cursor, then Resting clears the badges; both steps are
         ' needed, in this order.
         ScreenMode = MainScreenMode.PrepareToRest
@@ -1096,12 +1096,12 @@ Public Class MainScreen
 
         ScreenMode = MainScreenMode.PrepareToWork
 
-        File.Delete(Application.StartupPath & "\backups\" & ProfileToDelete)
+        File.Delete(Application.StartupPath & "\Backups\" & ProfileToDelete)
         ' Swaps the 4-character ".bak" suffix for ".scn" to find the companion file: "Daily.bak"
         ' gives "Daily.scn".
         ProfileToDelete = ProfileToDelete.Substring(0, ProfileToDelete.Length - 4) & ".scn"
-        If File.Exists(Application.StartupPath & "\backups\" & ProfileToDelete) Then
-            File.Delete(Application.StartupPath & "\backups\" & ProfileToDelete)
+        If File.Exists(Application.StartupPath & "\Backups\" & ProfileToDelete) Then
+            File.Delete(Application.StartupPath & "\Backups\" & ProfileToDelete)
         End If
         LogIt("The File: " & ProfileToDelete.Substring(0, ProfileToDelete.Length - 4) & ".bak was deleted sucessfuly", LogType.Information)
         LoadProfilesInMemory()
@@ -1201,7 +1201,7 @@ Public Class MainScreen
         ScreenMode = MainScreenMode.PrepareToWork
         ActiveRunningProfile = ProfileName
         LogIt("Restore operation initiated, Profile: " & ProfileName, LogType.Information)
-        If _BackupProfiles.GetProfile(ProfileName)._Schedule.TypeOfBackup = BackUpType.RESTOREZIPBACKUP Then
+        If _BackupProfiles.GetProfile(ProfileName)._Schedule.TypeOfBackup = BackUpType.ZIP Then
             ShowMovingSign2("Profile : " & ActiveRunningProfile & vbCrLf & "Copying Files to Source Folder", "Restoring Backup", 5500)
             ScreenMode = MainScreenMode.Working
             LogIt("Unzip backup Initiated..." & ProfileName, LogType.Information)
@@ -1222,9 +1222,10 @@ Public Class MainScreen
         Dim SourceFolderForScheck = _BackupProfiles.GetProfile(ProfileName)._SourceFolder
         Try
             ' Same path rule as ProcessActiveSync. If this throws, the check is skipped and the
-            ' restore window is still attempted.
-            DestinationFolderForScheck = DestinationFolderForScheck & SourceFolderForScheck.Substring(SourceFolderForScheck.LastIndexOf("\"))
-            If Directory.Exists(DestinationFolderForScheck) = False Then
+            ' restore window is still attempted. An FTP backup is on its server, where the
+            ' restore window looks for it.
+            DestinationFolderForScheck = DestinationFolderForScheck & SourceFolderForScheck.Substring(SourceFolderForScheck.LastIndexOfAny("\/".ToCharArray))
+            If Directory.Exists(DestinationFolderForScheck) = False And _BackupProfiles.GetProfile(ProfileName)._Schedule.TypeOfBackup <> BackUpType.FTP Then
                 Me.Cursor = Cursors.Default
                 LogIt("Destination folder does not exist. Check Profile configuration" & ProfileName, LogType.Warning)
                 MsgBox("Destination folder does not exist. Check Profile configuration" & ProfileName, MsgBoxStyle.Exclamation, "Restore Error")

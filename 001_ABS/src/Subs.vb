@@ -38,8 +38,8 @@ Module Subs
             With _MovingSign
                 ' skin.bmp and close.bmp must be in the startup folder. Any failure here is shown
                 ' in a message box, not thrown.
-                .ChangePopUpPicture(New Bitmap(Application.StartupPath & "\skin.bmp"), New Rectangle(120, 47, 100, 20), New Rectangle(40, 65, 230, 30))
-                .ChangeClosePicture(New Bitmap(Application.StartupPath & "\close.bmp"), 280, 43)
+                .ChangePopUpPicture(New Bitmap(IO.Path.Combine(Application.StartupPath, "skin.bmp")), New Rectangle(120, 47, 100, 20), New Rectangle(40, 65, 230, 30))
+                .ChangeClosePicture(New Bitmap(IO.Path.Combine(Application.StartupPath, "close.bmp")), 280, 43)
                 .PopUpHideDelay = 150
                 .PopUpStayDelay = timer
                 .TextClickEnabled = True

@@ -38,11 +38,11 @@ Public Class Timer
         End If
         For Each Backup In Subs._BackupProfiles.GetAllEnabledProfiles
             If Backup._Schedule.IsTimePassed() Then
-                Backup._ProfileTimeStatus = Enumerations.ProfileTimerStatus.Time
+                Backup._ProfileTimeStatus = Enumerations.ProfileTimerStatus.MarkedToWork
             End If
             ' Nothing here clears the Time status, so a profile held back by a running backup
             ' fires on a later tick.
-            If Backup._ProfileTimeStatus = Enumerations.ProfileTimerStatus.Time And Subs._BackupProfiles.IsBackupRuningProfile() = False Then
+            If Backup._ProfileTimeStatus = Enumerations.ProfileTimerStatus.MarkedToWork And Subs._BackupProfiles.IsBackupRuningProfile() = False Then
                 RaiseEvent BackupTimesUp(Backup._ProfileName)
                 RaiseEvent BackupEventAlert(" ", Enumerations.LogType.Warning)
                 RaiseEvent BackupEventAlert("Profile is UP... .ııll|̲̅̅●̲̅̅|̲̅̅=̲̅̅|̲̅̅●̲̅̅|llıı.♫♪   Backup NOW!!!     §- " & Backup._ProfileName, Enumerations.LogType.Warning)

@@ -232,7 +232,11 @@ Public Class Exposed
             For Each item As String In BackupList
                 If StopBackupProcess Then Exit Sub
                 Dim FileData As New IO.DirectoryInfo(item)
-                If FileData.Attributes = IO.FileAttributes.Directory Then
+                ' An FTP item is a path on the server, whose root stands for the destination
+                ' folder: "/Docs/a.txt" goes back to "<source root>/Docs/a.txt".
+                If Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.FTP Then
+                    PathIo.RestoreDir(item, RootBaseSource & item)
+                ElseIf FileData.Attributes = IO.FileAttributes.Directory Then
                     ' The target path swaps the destination root for the source root, and Replace
                     ' swaps every occurrence. For roots "E:\Backup" and "D:\Data",
                     ' "E:\Backup\Docs\a.txt" becomes "D:\Data\Docs\a.txt".

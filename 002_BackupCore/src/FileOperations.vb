@@ -156,24 +156,27 @@ Public Class FileOperations
 
     ''' <summary>
     ''' Brings a whole backed-up folder back into SourceFolder, decrypting when the profile
-    ''' encrypts. For an FTP profile BackupFolder is the folder's path on the server.
+    ''' encrypts. For an FTP profile BackupFolder is the path on the server of a folder (ending in
+    ''' "/") or of one file, which goes to the path SourceFolder.
     ''' </summary>
     Public Sub RestoreDir(ByVal BackupFolder As String, ByVal SourceFolder As String)
+        If Server IsNot Nothing AndAlso Not BackupFolder.EndsWith("/") Then
+            Act("File restored: " & SourceFolder, LogType.File,
+                Sub()
+                    Directory.CreateDirectory(Path.GetDirectoryName(SourceFolder))
+                    Server.Download(BackupFolder, SourceFolder)
+                    If Encrypted AndAlso SourceFolder.EndsWith(EncryptedExtension) Then
+                        CopyOut(SourceFolder, SourceFolder)
+                        File.Delete(SourceFolder)
+                    End If
+                End Sub)
+            Return
+        End If
         Directory.CreateDirectory(SourceFolder)
         If Server IsNot Nothing Then
             Dim Listing As FTPdirectory = Server.ListDirectoryDetail(BackupFolder)
             For Each Entry As FTPfileInfo In Listing.GetFiles("")
-                Dim Local As String = Path.Combine(SourceFolder, Entry.Filename)
-                If Encrypted AndAlso Local.EndsWith(EncryptedExtension) Then
-                    Act("File restored: " & Local, LogType.File,
-                        Sub()
-                            Server.Download(Entry.FullName, Local)
-                            CopyOut(Local, Local)
-                            File.Delete(Local)
-                        End Sub)
-                Else
-                    Act("File restored: " & Local, LogType.File, Sub() Server.Download(Entry.FullName, Local))
-                End If
+                RestoreDir(Entry.FullName, Path.Combine(SourceFolder, Entry.Filename))
             Next
             For Each Entry As FTPfileInfo In Listing.GetDirectories()
                 RestoreDir(Entry.FullName & "/", Path.Combine(SourceFolder, Entry.Filename))

@@ -1,0 +1,226 @@
+Imports System.IO
+Imports Enumerations = ProfilesManagement.Enumerations
+Imports ProfilesManagement.Profiles
+Imports LogType = ProfilesManagement.Enumerations.LogType
+
+Public Class MainScreenTests
+
+    Private Shared Function Tree(ByVal Program As ABS.MainScreen) As TreeView
+        Return Find(Of TreeView)(Program, "BackupTree")
+    End Function
+
+    Private Shared Function ProfileNames(ByVal Program As ABS.MainScreen) As String
+        Return String.Join(",", Tree(Program).Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).Select(Function(n) n.Text).OrderBy(Function(n) n))
+    End Function
+
+    Private Shared Sub ClickMenu(ByVal Owner As Object, ByVal Item As String)
+        Dim Found As Object = Member(Of Object)(Owner, Item)
+        If TypeOf Found Is MenuItem Then CType(Found, MenuItem).PerformClick() Else CType(Found, ToolStripMenuItem).PerformClick()
+    End Sub
+
+    Private Shared Function LogLines(ByVal Program As ABS.MainScreen) As List(Of String)
+        Return Find(Of ListView)(Program, "LogMessage").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToList()
+    End Function
+
+    <Fact>
+    Public Sub StartMakesTheSettingsListsTheProfilesAndRunsTheTimer()
+        Dim Scratch As String = FreshFolders()
+        WriteProfile("listed", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src")), MakeTree(Path.Combine(Scratch, "dst")))
+
+        RunProgram(Sub(Program, Boxes)
+                       Dim Settings As String = File.ReadAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll"))
+                       Assert.Equal({"[www]", "[General]", "[Update]", "[Backup]"}, Settings.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("[")))
+                       Assert.Equal("listed.bak", Tree(Program).Nodes(0).Nodes("Active").Nodes(0).Text)
+                       Assert.StartsWith("Daily @3:00 AM", Find(Of TextBox)(Program, "ScheduleLog").Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(2))
+                       Assert.True(Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled)
+                       Assert.True(Member(Of ABS.TaskBarIcon)(Program, "_TaskBarNotify").Visible)
+                       Program.Close()
+                       Assert.False(Program.Visible)
+                       Assert.False(Program.IsDisposed)
+                   End Sub)
+        Assert.Empty(Application.OpenForms.OfType(Of ABS.MainScreen))
+
+        File.WriteAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll"), File.ReadAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll")).Replace("MaxLogMemory = 1000", "MaxLogMemory = 7"))
+        RunProgram(Sub(Program, Boxes) Assert.Equal(7, Find(Of Controls.Log)(Program, "Log1").MaxNbrEvents))
+    End Sub
+
+    <Fact>
+    Public Sub AnotherRunningInstanceIsReportedAndNoStopsTheStart()
+        FreshFolders()
+        Dim Twins As New List(Of Process)
+        File.Copy("/bin/sleep", Path.Combine(Path.GetTempPath(), "AutomaticBackup"), True)
+        For Each Twin As Integer In {1, 2}
+            Twins.Add(Process.Start(Path.Combine(Path.GetTempPath(), "AutomaticBackup"), "30"))
+        Next
+        Try
+            Using Boxes As New MessageBoxAnswers
+                Boxes.Enqueue("No")
+                ABS.MainScreen.Main()
+                Assert.Equal({"There is another instance of Automatic Backup running in the background. Do you want to proceed?"}, Boxes.Texts)
+            End Using
+            Assert.Empty(Application.OpenForms.OfType(Of ABS.MainScreen))
+        Finally
+            Twins.ForEach(Sub(t) t.Kill())
+        End Try
+    End Sub
+
+    Private Shared Function OpenedConfiguration() As ABS.ProfileConfiguration
+        Return Application.OpenForms.OfType(Of ABS.ProfileConfiguration).Single(Function(f) Not f.IsDisposed)
+    End Function
+
+    <Fact>
+    Public Sub AddAndEditOpenTheConfigurationAndSaveShowsTheProfile()
+        Dim Scratch As String = FreshFolders()
+        RunProgram(Sub(Program, Boxes)
+                       Find(Of Button)(Program, "ProfileAdd").PerformClick()
+                       Dim Configuration As ABS.ProfileConfiguration = OpenedConfiguration()
+                       Find(Of Control)(Configuration, "ProfileName").Text = "added"
+                       Find(Of Control)(Configuration, "SourceFolder").Text = MakeTree(Path.Combine(Scratch, "src"))
+                       Find(Of Control)(Configuration, "DestinationFolder").Text = MakeTree(Path.Combine(Scratch, "dst"))
+                       Find(Of RadioButton)(Configuration, "DirectCopy").Checked = True
+                       Find(Of RadioButton)(Configuration, "Daily").Checked = True
+                       Find(Of Button)(Configuration, "EnableProfile").PerformClick()
+                       Find(Of Button)(Configuration, "Save").PerformClick()
+                       Assert.True(Configuration.IsDisposed)
+                       Assert.True(File.Exists(Path.Combine(BackupsFolder, "added.bak")))
+                       Assert.Equal("added.bak", ProfileNames(Program))
+
+                       RightClick(Program, "added.bak")
+                       ClickMenu(Find(Of BackupTreeView.BackupTreeView)(Program, "BackupTreeView"), "EditToolStripMenuItem")
+                       Configuration = OpenedConfiguration()
+                       Assert.Equal("added.bak", Find(Of Control)(Configuration, "ProfileName").Text)
+                       Find(Of RadioButton)(Configuration, "Weekly").Checked = True
+                       Find(Of Button)(Configuration, "Save").PerformClick()
+                       Assert.Contains("DirectCopy|Weekly|", File.ReadAllText(Path.Combine(BackupsFolder, "added.bak")))
+
+                       Find(Of Button)(Program, "ProfileAdd").PerformClick()
+                       Find(Of Button)(OpenedConfiguration(), "Cancel").PerformClick()
+                       Assert.Empty(Application.OpenForms.OfType(Of ABS.ProfileConfiguration).Where(Function(f) Not f.IsDisposed))
+                       Assert.Empty(Boxes.Texts)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RunCopiesTheSelectedProfileWithProgressAndLogsAndCancelStopsIt()
+        Dim Scratch As String = FreshFolders()
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "sub/b.txt")
+        WriteProfile("run", Enumerations.BackUpType.DirectCopy, Source, MakeTree(Path.Combine(Scratch, "dst")))
+        Dim Many As String = MakeTree(Path.Combine(Scratch, "many"), Enumerable.Range(1, 300).Select(Function(n) "f" & n & ".txt").ToArray())
+        WriteProfile("many", Enumerations.BackUpType.DirectCopy, Many, MakeTree(Path.Combine(Scratch, "dst2")), Sub(p) p._Schedule.Time = "4:00 AM")
+
+        RunProgram(Sub(Program, Boxes)
+                       Dim Progress As New List(Of Integer)
+                       Dim Bar As Controls.ProgressbarWithPercentage = Find(Of Controls.ProgressbarWithPercentage)(Program, "ProgressBar")
+                       AddHandler Bar.Invalidated, Sub() If Bar.Visible Then Progress.Add(Bar.Value)
+                       Dim Node As TreeNode = Tree(Program).Nodes.Find("run.bak", True)(0)
+                       Tree(Program).SelectedNode = Node
+                       Invoke(Tree(Program), "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(Node, MouseButtons.Left, 1, 0, 0))
+                       Find(Of Button)(Program, "ProfileRun").PerformClick()
+
+                       Assert.Equal("a.txt sub/b.txt", ListTree(Path.Combine(Scratch, "dst", "src")))
+                       Assert.Contains(100, Progress)
+                       Assert.True(File.Exists(Path.Combine(BackupsFolder, "run.scn")))
+                       Assert.Contains("Backup completed sucessfuly", File.ReadAllText(Path.Combine(BackupsFolder, "run.log")))
+                       Assert.Contains(LogLines(Program), Function(l) l.Contains("Incremental backup started for [ run.bak ]"))
+                       Assert.Equal("run.scn", Tree(Program).Nodes.Find("run.bak", True)(0).Nodes(0).Text)
+                       Assert.Equal("Run", Find(Of Button)(Program, "ProfileRun").Text)
+
+                       Dim Canceller As New Timer With {.Interval = 1}
+                       AddHandler Canceller.Tick, Sub()
+                                                      If Not Directory.Exists(Path.Combine(Scratch, "dst2", "many")) Then Return
+                                                      Canceller.Stop()
+                                                      Find(Of Button)(Program, "ProfileRun").PerformClick()
+                                                  End Sub
+                       Canceller.Start()
+                       Program.LogIt("", LogType.Information)
+                       Tree(Program).SelectedNode = Tree(Program).Nodes.Find("many.bak", True)(0)
+                       Find(Of Button)(Program, "ProfileRun").PerformClick()
+                       Assert.Contains(Boxes.Texts, Function(t) t.StartsWith("Backup operation for many.bak was cancelled at "))
+                       Assert.InRange(ListTree(Path.Combine(Scratch, "dst2", "many")).Split(" "c).Length, 0, 299)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DueProfileRunsOnTheTickAndTheScheduleListsTheHealthyOnes()
+        Dim Scratch As String = FreshFolders()
+        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        Dim Clock As New Globalization.CultureInfo("en-US")
+        WriteProfile("due", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src"), "a.txt"), MakeTree(Path.Combine(Scratch, "dst")), Sub(p) p._Schedule.Time = Now.AddMinutes(1).ToString("h:mm tt", Clock))
+        WriteProfile("later", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src2")), MakeTree(Path.Combine(Scratch, "dst2")), Sub(p) p._Schedule.Time = Now.AddHours(2).ToString("h:mm tt", Clock))
+        WriteProfile("off", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src3")), MakeTree(Path.Combine(Scratch, "dst3")), Sub(p) p._ProfileEnabled = False)
+
+        RunProgram(Sub(Program, Boxes)
+                       Dim Schedule As String = Find(Of TextBox)(Program, "ScheduleLog").Text
+                       Assert.Contains("due.bak", Schedule)
+                       Assert.Contains("later.bak", Schedule)
+                       Assert.DoesNotContain("off.bak", Schedule)
+
+                       Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
+                       Assert.Equal("a.txt", ListTree(Path.Combine(Scratch, "dst", "src")))
+                       Assert.Equal("", ListTree(Path.Combine(Scratch, "dst2", "src2")))
+
+                       ClickMenu(Program, "Mnu_NextBackUp")
+                       Dim Listed As String() = Boxes.Texts.Last().Split({ControlChars.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+                       Assert.StartsWith("due.bak:  Daily @", Listed(0))
+                       Assert.StartsWith("later.bak:  Daily @", Listed(1))
+                   End Sub)
+    End Sub
+
+    Private Shared Sub Check(ByVal Grid As AdvancedDataGridView.TreeGridView, ByVal Name As String)
+        Dim Node As AdvancedDataGridView.TreeGridNode = Grid.Rows.Cast(Of AdvancedDataGridView.TreeGridNode).First(Function(n) CStr(n.Cells(1).Value) = Name)
+        Invoke(Grid, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, Node.Index, 2, 2, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+        Invoke(Grid, "OnCellContentClick", New DataGridViewCellEventArgs(0, Node.Index))
+    End Sub
+
+    ''' <summary>
+    ''' Picks Restore in the tree menu, checks the named rows in the restore window and presses OK.
+    ''' </summary>
+    Private Shared Sub RestoreItems(ByVal Program As ABS.MainScreen, ByVal Profile As String, ParamArray Names() As String)
+        RightClick(Program, Profile)
+        ClickMenu(Find(Of BackupTreeView.BackupTreeView)(Program, "BackupTreeView"), "RestoreBackupToolStripMenuItem")
+        Dim Window As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "from -> " & Profile & "(Destination)")
+        Dim Grid As AdvancedDataGridView.TreeGridView = Find(Of AdvancedDataGridView.TreeGridView)(Window, "TreeGrid")
+        For Each Name As String In Names
+            Check(Grid, Name)
+        Next
+        Find(Of Button)(Window, "ok").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub RestoreBringsPickedItemsBackAndAZipProfileUnzips()
+        Dim Scratch As String = FreshFolders()
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "b.txt", "sub/c.txt")
+        Dim Destination As String = MakeTree(Path.Combine(Scratch, "dst"))
+        Call New BackupCore.Exposed(WriteProfile("copy", Enumerations.BackUpType.DirectCopy, Source, Destination)).DoBackup()
+        Dim Zipped As String = MakeTree(Path.Combine(Scratch, "zipped"), "z.txt")
+        Call New BackupCore.Exposed(WriteProfile("zip", Enumerations.BackUpType.ZIP, Zipped, Destination, Sub(p)
+                                                                                                            p._ZIPtargetFile = "z.zip"
+                                                                                                            p._Schedule.Time = "5:00 AM"
+                                                                                                        End Sub)).DoBackup()
+        Directory.Delete(Source, True)
+        File.Delete(Path.Combine(Zipped, "z.txt"))
+
+        RunProgram(Sub(Program, Boxes)
+                       RestoreItems(Program, "copy.bak", "a.txt", "sub")
+                       Assert.Equal("a.txt sub/c.txt", ListTree(Source))
+
+                       RightClick(Program, "zip.bak")
+                       ClickMenu(Find(Of BackupTreeView.BackupTreeView)(Program, "BackupTreeView"), "RestoreBackupToolStripMenuItem")
+                       Assert.Equal("z.txt", File.ReadAllText(Path.Combine(Zipped, "z.txt")))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FtpRestoreDownloadsPickedItems()
+        Dim Scratch As String = FreshFolders()
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"))
+        Using Server As New FtpServer(MakeTree(Path.Combine(Scratch, "ftp"), "src/a.txt", "src/b.txt", "src/sub/c.txt"))
+            WriteProfile("remote", Enumerations.BackUpType.FTP, Source, MakeTree(Path.Combine(Scratch, "dst")),
+                         Sub(p) p._FTPdata = New Enumerations.FTPdetails With {.FTPaddress = Server.Address, .FTPuser = "user", .FTPpassword = "secret"})
+            RunProgram(Sub(Program, Boxes)
+                           RestoreItems(Program, "remote.bak", "src")
+                           Assert.Equal("a.txt b.txt sub/c.txt", ListTree(Source))
+                       End Sub)
+        End Using
+    End Sub
+End Class

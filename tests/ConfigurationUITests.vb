@@ -5,14 +5,13 @@ Imports ProfilesManagement.Profiles
 Public Class ConfigurationUITests
 
     ''' <summary>
-    ''' The configuration screen in a window, as the profile configuration window holds it.
+    ''' The profile configuration window as the main window opens it, and its screen.
     ''' </summary>
-    Private Shared Function OpenScreen(ByVal Host As Form) As ConfigurationUI.ConfigurationUI
-        Dim Screen As New ConfigurationUI.ConfigurationUI With {.Dock = DockStyle.Fill}
-        Host.Size = New Size(700, 360)
-        Host.Controls.Add(Screen)
-        Host.Show()
-        Return Screen
+    Private Shared Function OpenScreen(ByRef Window As ABS.ProfileConfiguration, Optional ByVal Profile As String = "") As ConfigurationUI.ConfigurationUI
+        Window = New ABS.ProfileConfiguration
+        If Profile <> "" Then Window.loadProfile(Profile)
+        Window.Show()
+        Return Find(Of ConfigurationUI.ConfigurationUI)(Window, "ConfigurationUI1")
     End Function
 
     Private Shared Sub Type(ByVal Screen As Control, ByVal Box As String, ByVal Text As String)
@@ -37,20 +36,20 @@ Public Class ConfigurationUITests
     <Fact>
     Public Sub NewProfileIsSavedWithTheValuesOnScreen()
         Dim Scratch As String = FreshFolders()
-        Using Host As New Form
-            Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Host)
-            Type(Screen, "ProfileName", "nightly")
-            Type(Screen, "SourceFolder", MakeTree(Path.Combine(Scratch, "src")))
-            Type(Screen, "DestinationFolder", MakeTree(Path.Combine(Scratch, "dst")))
-            Click(Screen, "DirectCopy")
-            Click(Screen, "Daily")
-            Type(Screen, "Hour", "9")
-            Type(Screen, "Min", "30")
-            Type(Screen, "AmPm", "PM")
-            Click(Screen, "EnableProfile")
-            Assert.Equal("Disable Profile", Find(Of Button)(Screen, "EnableProfile").Text)
-            Assert.True(CBool(Screen.ShowGetFullProfile.SaveProfile))
-        End Using
+        Dim Window As ABS.ProfileConfiguration = Nothing
+        Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Window)
+        Type(Screen, "ProfileName", "nightly")
+        Type(Screen, "SourceFolder", MakeTree(Path.Combine(Scratch, "src")))
+        Type(Screen, "DestinationFolder", MakeTree(Path.Combine(Scratch, "dst")))
+        Click(Screen, "DirectCopy")
+        Click(Screen, "Daily")
+        Type(Screen, "Hour", "9")
+        Type(Screen, "Min", "30")
+        Type(Screen, "AmPm", "PM")
+        Click(Screen, "EnableProfile")
+        Assert.Equal("Disable Profile", Find(Of Button)(Screen, "EnableProfile").Text)
+        Click(Window, "Save")
+        Assert.True(Window.IsDisposed)
 
         Dim Saved As New BackupProfileExposed("nightly.bak")
         Assert.True(Saved._ProfileOK)
@@ -74,24 +73,22 @@ Public Class ConfigurationUITests
         Profile._AdvanceOptions.IncludeEverythingInsideTheList = False
         Assert.True(CBool(Profile.SaveProfile))
 
-        Using Host As New Form
-            Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Host)
-            Screen.LoadProfileFromName = "weekly.bak"
-            Assert.True(Find(Of RadioButton)(Screen, "FTP").Checked)
-            Assert.True(Find(Of RadioButton)(Screen, "Yearly").Checked)
-            Assert.Equal("7|05|AM|Friday|2|March", String.Join("|", {"Hour", "Min", "AmPm", "DayX", "FreqX", "MonthX"}.Select(Function(b) Find(Of Control)(Screen, b).Text)))
-            Assert.True(Find(Of Control)(Screen, "MonthX").Enabled)
-            Assert.Equal("127.0.0.1:2121|me", Find(Of Control)(Screen, "FTP_url").Text & "|" & Find(Of Control)(Screen, "FTP_user").Text)
-            Assert.True(Find(Of CheckBox)(Screen, "Encription").Checked)
-            Assert.True(Find(Of RadioButton)(Screen, "EveryThingButList").Checked)
-            Assert.Equal("*.doc", Find(Of Control)(Screen, "FilterList").Text)
-            Assert.Equal("Disable Profile", Find(Of Button)(Screen, "EnableProfile").Text)
-            Assert.StartsWith("Yearly Every March @7:05 AM", Find(Of Control)(Screen, "CurrentSchedule").Text)
+        Dim Window As ABS.ProfileConfiguration = Nothing
+        Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Window, "weekly.bak")
+        Assert.True(Find(Of RadioButton)(Screen, "FTP").Checked)
+        Assert.True(Find(Of RadioButton)(Screen, "Yearly").Checked)
+        Assert.Equal("7|05|AM|Friday|2|March", String.Join("|", {"Hour", "Min", "AmPm", "DayX", "FreqX", "MonthX"}.Select(Function(b) Find(Of Control)(Screen, b).Text)))
+        Assert.True(Find(Of Control)(Screen, "MonthX").Enabled)
+        Assert.Equal("127.0.0.1:2121|me", Find(Of Control)(Screen, "FTP_url").Text & "|" & Find(Of Control)(Screen, "FTP_user").Text)
+        Assert.True(Find(Of CheckBox)(Screen, "Encription").Checked)
+        Assert.True(Find(Of RadioButton)(Screen, "EveryThingButList").Checked)
+        Assert.Equal("*.doc", Find(Of Control)(Screen, "FilterList").Text)
+        Assert.Equal("Disable Profile", Find(Of Button)(Screen, "EnableProfile").Text)
+        Assert.StartsWith("Yearly Every March @7:05 AM", Find(Of Control)(Screen, "CurrentSchedule").Text)
 
             Click(Screen, "Zip")
             Type(Screen, "ZipFileName", "weekly.zip")
-            Assert.True(CBool(Screen.ShowGetFullProfile.SaveProfile))
-        End Using
+            Click(Window, "Save")
 
         Dim Saved As New BackupProfileExposed("weekly.bak")
         Assert.Equal(Enumerations.BackUpType.ZIP, Saved._Schedule.TypeOfBackup)
@@ -99,13 +96,21 @@ Public Class ConfigurationUITests
         Assert.Equal(Enumerations.Months.March, Saved._Schedule.MonthName)
         Assert.True(Saved._AdvanceOptions.EncriptionEnabled)
         Assert.False(Saved._AdvanceOptions.IncludeEverythingInsideTheList)
+
+        Dim Before As String = File.ReadAllText(Path.Combine(BackupsFolder, "weekly.bak"))
+        Screen = OpenScreen(Window, "weekly.bak")
+        Click(Screen, "DirectCopy")
+        Type(Screen, "ProfileName", "other")
+        Click(Window, "Cancel")
+        Assert.Equal(Before, File.ReadAllText(Path.Combine(BackupsFolder, "weekly.bak")))
+        Assert.False(File.Exists(Path.Combine(BackupsFolder, "other.bak")))
     End Sub
 
     <Fact>
     Public Sub SideTreeFollowsTheTypeAndNavigationWalksItsPages()
         FreshFolders()
-        Using Host As New Form
-            Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Host)
+        Dim Window As ABS.ProfileConfiguration = Nothing
+        Using Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Window), Closer As Form = Window
             Assert.Equal("FileConfiguration,TypeofBackup,Schedule,FolderConfiguration,Status", Pages(Screen))
             Click(Screen, "Zip")
             Assert.Equal("FileConfiguration,TypeofBackup,Schedule,FileZipName,FolderConfiguration,Status", Pages(Screen))
@@ -146,8 +151,8 @@ Public Class ConfigurationUITests
             ._Schedule = New BackupProfileSchedule With {.TypeOfBackup = Enumerations.BackUpType.ZIP, .Frequency = Enumerations.BackUpFrequency.Weekly, .Time = "6:15 PM", .DayOfTheWeek = Enumerations.Days.Sunday, .Repetitions = "1"}}
         Assert.True(CBool(Template.SaveProfile))
 
-        Using Host As New Form
-            Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Host)
+        Dim Window As ABS.ProfileConfiguration = Nothing
+        Using Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Window), Closer As Form = Window
             Type(Screen, "ProfileName", "copy")
             Find(Of ComboBox)(Screen, "ExistingProfiles").SelectedItem = "template.bak"
             Assert.Equal("copy", Find(Of Control)(Screen, "ProfileName").Text)

@@ -117,6 +117,8 @@ Public Module Helpers
                 End Sub
             Starter.Start()
             ABS.MainScreen.Main()
+            ' Takes in the quit message that Main's Application.Exit leaves for this thread.
+            Application.DoEvents()
             Starter.Dispose()
         End Using
         If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
@@ -180,11 +182,16 @@ Public Class MessageBoxAnswers
     Private Sub Watcher_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watcher.Tick
         For Each Box As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Box.GetType().Name <> "MessageBoxForm" OrElse Not Box.Visible Then Continue For
-            Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
-            Dim Answer As String = If(Answers.Count > 0, Answers.Dequeue(), "")
+            Dim Answer As String = If(Answers.Count > 0, Answers.Peek(), "")
             Dim Buttons As Button() = CType(Box.GetType().GetField("buttons", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box), Button()).Where(Function(b) b IsNot Nothing).ToArray()
             Dim Pick As Button = Buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
-            If Pick Is Nothing Then Pick = Buttons.First()
+            If Pick Is Nothing Then
+                ' A queued caption may not be on the box yet.
+                If Answer <> "" Then Continue For
+                Pick = Buttons.First()
+            End If
+            If Answer <> "" Then Answers.Dequeue()
+            Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
             Pick.PerformClick()
         Next
     End Sub

@@ -223,4 +223,185 @@ Public Class MainScreenTests
                        End Sub)
         End Using
     End Sub
+
+    Private Shared Sub TreeMenu(ByVal Program As ABS.MainScreen, ByVal Profile As String, ByVal Item As String)
+        If Profile <> "" Then RightClick(Program, Profile)
+        ClickMenu(Find(Of BackupTreeView.BackupTreeView)(Program, "BackupTreeView"), Item)
+    End Sub
+
+    Private Shared Function Watched(ByVal Program As ABS.MainScreen) As String
+        Return String.Join(",", Member(Of BackupCore.FileWatcher)(Program, "Sync").SyncFolders.GetActiveFoldersNames().Cast(Of String).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(p) p))
+    End Function
+
+    <Fact>
+    Public Sub TreeMenuEnablesRenamesDeletesChecksReloadsAndSorts()
+        Dim Scratch As String = FreshFolders()
+        WriteProfile("plain", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src")), MakeTree(Path.Combine(Scratch, "dst")))
+        WriteProfile("live", Enumerations.BackUpType.SyncOnlySource, MakeTree(Path.Combine(Scratch, "watched")), MakeTree(Path.Combine(Scratch, "mirror")),
+                     Sub(p)
+                         p._Schedule.Time = "4:00 AM"
+                         p._AdvanceOptions.BackUpMode = Enumerations.BackUpMode.Live
+                         p._AdvanceOptions.EncriptionEnabled = True
+                     End Sub)
+        File.WriteAllText(Path.Combine(BackupsFolder, "plain.scn"), "")
+
+        RunProgram(Sub(Program, Boxes)
+                       Assert.Equal("watched", Watched(Program))
+                       TreeMenu(Program, "live.bak", "EnableDisableToolStripMenuItem")
+                       Assert.Contains("BackUpEnabled = False", File.ReadAllText(Path.Combine(BackupsFolder, "live.bak")))
+                       Assert.Equal("", Watched(Program))
+                       Assert.Equal("live.bak", Tree(Program).Nodes(0).Nodes("Dormant").Nodes(0).Text)
+                       TreeMenu(Program, "live.bak", "EnableDisableToolStripMenuItem")
+                       Assert.Equal("watched", Watched(Program))
+
+                       TreeMenu(Program, "plain.bak", "ProfileHealthToolStripMenuItem")
+                       Assert.StartsWith("Profile : ' plain.bak ' is OK", Boxes.Texts.Last())
+
+                       Directory.Delete(Path.Combine(Scratch, "dst"))
+                       TreeMenu(Program, "", "ReloadProfilesToolStripMenuItem")
+                       Assert.Equal("plain.bak", Tree(Program).Nodes(0).Nodes("Broken").Nodes(0).Text)
+                       TreeMenu(Program, "plain.bak", "ProfileHealthToolStripMenuItem")
+                       Assert.Contains("( DestinationMissing )", Boxes.Texts.Last())
+
+                       Dim Node As TreeNode = RightClick(Program, "plain.bak")
+                       Invoke(Tree(Program), "OnAfterLabelEdit", New NodeLabelEditEventArgs(Node, "renamed"))
+                       Assert.True(File.Exists(Path.Combine(BackupsFolder, "renamed.bak")))
+                       Assert.False(File.Exists(Path.Combine(BackupsFolder, "plain.bak")))
+
+                       File.Move(Path.Combine(BackupsFolder, "plain.scn"), Path.Combine(BackupsFolder, "renamed.scn"))
+                       TreeMenu(Program, "", "ReloadProfilesToolStripMenuItem")
+                       Boxes.Enqueue("Yes")
+                       TreeMenu(Program, "renamed.bak", "DeleteToolStripMenuItem")
+                       Assert.False(File.Exists(Path.Combine(BackupsFolder, "renamed.bak")))
+                       Assert.False(File.Exists(Path.Combine(BackupsFolder, "renamed.scn")))
+                       Assert.Equal("live.bak", ProfileNames(Program))
+
+                       TreeMenu(Program, "", "SortByFrequencyToolStripMenuItem")
+                       Assert.Equal("live.bak", Tree(Program).Nodes(0).Nodes("Other").Nodes(0).Text)
+                       TreeMenu(Program, "", "SortByTypeToolStripMenuItem")
+                       Assert.Equal("live.bak", Tree(Program).Nodes(0).Nodes("Live").Nodes(0).Text)
+                       TreeMenu(Program, "", "SortByEncryptionToolStripMenuItem")
+                       Assert.Equal("live.bak", Tree(Program).Nodes(0).Nodes("Encripted").Nodes(0).Text)
+                       TreeMenu(Program, "", "SortByStatusToolStripMenuItem")
+                       Assert.Equal("live.bak", Tree(Program).Nodes(0).Nodes("Active").Nodes(0).Text)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LiveSyncProfilesMirrorFromTheStart()
+        Dim Scratch As String = FreshFolders()
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "both"))
+        Dim Destination As String = MakeTree(Path.Combine(Scratch, "other"))
+        MakeTree(Path.Combine(Destination, "both"))
+        WriteProfile("twoway", Enumerations.BackUpType.SyncBothWays, Source, Destination)
+
+        RunProgram(Sub(Program, Boxes)
+                       File.WriteAllText(Path.Combine(Source, "from-source.txt"), "1")
+                       Assert.True(WaitFor(Function() File.Exists(Path.Combine(Destination, "both", "from-source.txt"))))
+                       File.WriteAllText(Path.Combine(Destination, "both", "from-destination.txt"), "2")
+                       Assert.True(WaitFor(Function() File.Exists(Path.Combine(Source, "from-destination.txt"))))
+                       Assert.True(WaitFor(Function() LogLines(Program).Any(Function(l) l.EndsWith(" : @-{Source}/both/from-destination.txt"))))
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The device-change message that Windows sends for a drive letter (537 with a volume mask).
+    ''' </summary>
+    Private Shared Sub SendDeviceChange(ByVal Program As ABS.MainScreen, ByVal Change As Integer, ByVal DriveLetter As Char)
+        Dim Volume As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(20)
+        Runtime.InteropServices.Marshal.Copy({20, 2, 0, 1 << (Asc(DriveLetter) - Asc("A"c)), 0}, 0, Volume, 5)
+        Invoke(Program, "WndProc", Message.Create(Program.Handle, 537, New IntPtr(Change), Volume))
+    End Sub
+
+    <Fact>
+    Public Sub ArrivingDriveRunsItsProfileAfterAskingAndRemovalForgetsIt()
+        Dim Scratch As String = FreshFolders()
+        Dim Here As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Scratch
+        Try
+            MakeTree(Path.Combine(Scratch, "E:", "Backup", "data"))
+            WriteProfile("usb", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "data"), "a.txt", "sub/b.txt"), "E:\Backup")
+            RunProgram(Sub(Program, Boxes)
+                           Boxes.Enqueue("Always")
+                           SendDeviceChange(Program, &H8000, "E"c)
+                           Assert.True(WaitFor(Function() File.Exists(Path.Combine(BackupsFolder, "usb.log"))))
+                           Assert.Equal("a.txt sub/b.txt", ListTree(Path.Combine(Scratch, "E:", "Backup", "data")))
+                           Assert.Contains("Do you want to Sync & Backup profile: " & vbCrLf & "     usb.bak", Boxes.Texts)
+                           Assert.Contains("USBautoSyncAndBackupOnPlugIn = True", File.ReadAllText(Path.Combine(BackupsFolder, "usb.bak")))
+
+                           Dim Profiles As BackupProfileItems = CType(GetType(ABS.MainScreen).Assembly.GetType("ABS.Subs").GetField("_BackupProfiles").GetValue(Nothing), BackupProfileItems)
+                           Assert.Equal("E:", Profiles.NewDetectedDrive.DriveLetter)
+                           SendDeviceChange(Program, &H8004, "E"c)
+                           Assert.Equal("", Profiles.NewDetectedDrive.DriveLetter)
+                       End Sub)
+        Finally
+            Environment.CurrentDirectory = Here
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LogLevelFiltersTheTitleClearsAndTheBadgeAcknowledges()
+        FreshFolders()
+        RunProgram(Sub(Program, Boxes)
+                       Dim Level As HScrollBar = Find(Of HScrollBar)(Program, "LogFileDetailLevel")
+                       Level.Value = 1
+                       Invoke(Level, "OnScroll", New ScrollEventArgs(ScrollEventType.EndScroll, 1))
+                       Assert.Equal("Log File: 1-Errors Only", Find(Of Controls.CustomGroupBox)(Program, "BoxLogFile").Title)
+                       Program.LogIt("an information", LogType.Information)
+                       Program.LogIt("an error", LogType.Errors)
+                       Assert.Equal("an error", LogLines(Program).Last())
+                       Assert.DoesNotContain("an information", LogLines(Program))
+
+                       Boxes.Enqueue("Yes")
+                       Invoke(Find(Of Label)(Find(Of Controls.CustomGroupBox)(Program, "BoxLogFile"), "GroupTitle"), "OnClick", EventArgs.Empty)
+                       Assert.Empty(LogLines(Program))
+
+                       Program.LogIt("a warning", LogType.Warning)
+                       Assert.NotNull(Find(Of PictureBox)(Program, "BackupIcon").Image)
+                       Boxes.Enqueue("Yes")
+                       Invoke(Find(Of PictureBox)(Program, "BackupIcon"), "OnClick", EventArgs.Empty)
+                       Assert.Equal("Do you want to clear the Events Notifications?", Boxes.Texts.Last())
+                       Assert.Null(Find(Of PictureBox)(Program, "BackupIcon").Image)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RefreshListsTheDrivesWithTheirSpace()
+        FreshFolders()
+        RunProgram(Sub(Program, Boxes)
+                       Find(Of Button)(Program, "RefreshHDinfo").PerformClick()
+                       Dim Drives As String = Find(Of Label)(Program, "HDanalysis").Text
+                       Assert.Contains("/ (", Drives)
+                       Assert.Matches("-> Free Space: [0-9.]+ [KMG]?B", Drives)
+                       Assert.Contains("-> Total Space: ", Drives)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TrayMenuShowsStartsWithTheSystemPausesAndResumes()
+        FreshFolders()
+        RunProgram(Sub(Program, Boxes)
+                       Program.Close()
+                       ClickMenu(Program, "Mnu_Restore")
+                       Assert.True(Program.Visible)
+
+                       Dim Run As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+                       Dim StartWithSystem As MenuItem = Member(Of MenuItem)(Program, "MenuItem3")
+                       If StartWithSystem.Checked Then StartWithSystem.PerformClick()
+                       StartWithSystem.PerformClick()
+                       Assert.Equal(Application.ExecutablePath, Run.GetValue("AutomaticBackup"))
+                       StartWithSystem.PerformClick()
+                       Assert.Null(Run.GetValue("AutomaticBackup"))
+
+                       Dim Clock As Timer = Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime")
+                       ClickMenu(Program, "Mnu_PauseRestart")
+                       Assert.False(Clock.Enabled)
+                       Assert.False(Program.Visible)
+                       ClickMenu(Program, "Mnu_PauseRestart")
+                       Assert.True(Clock.Enabled)
+
+                       ClickMenu(Program, "Mnu_SkipNext")
+                       Assert.True(Application.OpenForms.OfType(Of ToolBox.TaskBarNotifier).Any(Function(f) f.Visible AndAlso f.Text = "Feature not ready yet!"))
+                   End Sub)
+    End Sub
 End Class

@@ -139,7 +139,7 @@ Public Class BackupCoreTests
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "sub/b.txt")
         Dim Root As String = Directory.CreateDirectory(Path.Combine(Scratch, "ftp")).FullName
         Dim Profile As BackupProfileExposed
-        Using Server As New FtpServer(Root)
+        Using Server As LocalServer = LocalServer.Ftp(Root)
             Profile = WriteProfile("remote", Enumerations.BackUpType.FTP, Source, Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName,
                                    Sub(p) p._FTPdata = New Enumerations.FTPdetails With {.FTPaddress = Server.Address, .FTPuser = "user", .FTPpassword = "secret"})
             Assert.Equal("/src/a.txt /src/sub/b.txt", RunBackup(Profile))

@@ -54,7 +54,7 @@ Public Class BackupResultsTests
     Public Sub FtpRestoreListsTheServer()
         Dim Scratch As String = FreshFolders()
         Dim Root As String = MakeTree(Path.Combine(Scratch, "ftp"), "src/a.txt", "src/sub/b.txt", "top.txt")
-        Using Server As New FtpServer(Root), Restore As New RestoreUI(Profile(Enumerations.BackUpType.FTP, MakeTree(Path.Combine(Scratch, "src")), Scratch, Server.Address), "To: source")
+        Using Server As LocalServer = LocalServer.Ftp(Root), Restore As New RestoreUI(Profile(Enumerations.BackUpType.FTP, MakeTree(Path.Combine(Scratch, "src")), Scratch, Server.Address), "To: source")
             Restore.UI.Show()
             Dim Grid As TreeGridView = Find(Of TreeGridView)(Restore.UI, "TreeGrid")
             Assert.Equal({"/|Root|False", "-src||True", "-top.txt|7 bytes|True"}, Shown(Grid))

@@ -202,22 +202,29 @@ Public Class MessageBoxAnswers
 End Class
 
 ''' <summary>
-''' A real FTP server (Debian's pyftpdlib) on 127.0.0.1 and a free port, sharing one folder.
+''' A real server on 127.0.0.1 and a free port, sharing one folder: Debian's pyftpdlib for FTP (user
+''' "user", password "secret") or Python's own HTTP server.
 ''' </summary>
-Public Class FtpServer
+Public Class LocalServer
     Implements IDisposable
 
     Public ReadOnly Port As Integer
-    Public ReadOnly Root As String
     Private ReadOnly Server As Process
 
-    Public Sub New(ByVal Root As String)
-        Me.Root = Root
+    Public Shared Function Ftp(ByVal Root As String) As LocalServer
+        Return New LocalServer("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u user -P secret", Root)
+    End Function
+
+    Public Shared Function Web(ByVal Root As String) As LocalServer
+        Return New LocalServer("-m http.server {0} --bind 127.0.0.1 --directory ""{1}""", Root)
+    End Function
+
+    Private Sub New(ByVal Arguments As String, ByVal Root As String)
         Dim Probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         Probe.Start()
         Port = CType(Probe.LocalEndpoint, Net.IPEndPoint).Port
         Probe.Stop()
-        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u user -P secret", Port, Root)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format(Arguments, Port, Root)) With {.UseShellExecute = False, .RedirectStandardError = True})
         Server.BeginErrorReadLine()
         For Attempt As Integer = 1 To 100
             Try
@@ -228,7 +235,7 @@ Public Class FtpServer
                 Threading.Thread.Sleep(100)
             End Try
         Next
-        Throw New TimeoutException("FTP server did not start")
+        Throw New TimeoutException("Server did not start: " & Arguments)
     End Sub
 
     Public ReadOnly Property Address As String

@@ -214,7 +214,7 @@ Public Class MainScreenTests
     Public Sub FtpRestoreDownloadsPickedItems()
         Dim Scratch As String = FreshFolders()
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"))
-        Using Server As New FtpServer(MakeTree(Path.Combine(Scratch, "ftp"), "src/a.txt", "src/b.txt", "src/sub/c.txt"))
+        Using Server As LocalServer = LocalServer.Ftp(MakeTree(Path.Combine(Scratch, "ftp"), "src/a.txt", "src/b.txt", "src/sub/c.txt"))
             WriteProfile("remote", Enumerations.BackUpType.FTP, Source, MakeTree(Path.Combine(Scratch, "dst")),
                          Sub(p) p._FTPdata = New Enumerations.FTPdetails With {.FTPaddress = Server.Address, .FTPuser = "user", .FTPpassword = "secret"})
             RunProgram(Sub(Program, Boxes)

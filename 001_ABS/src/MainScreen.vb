@@ -1363,17 +1363,17 @@ Public Class MainScreen
     End Sub
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
         Try
-            System.Diagnostics.Process.Start(Application.StartupPath & "\ReleaseNotes.txt")
+            ProfilesManagement.Desktop.Open(Application.StartupPath & "\ReleaseNotes.txt")
         Catch ex As Exception
             LogIt("Release notes file missing!", LogType.Warning) ' have warning icon
         End Try
     End Sub
 
     Private Sub Mnu_About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_About.Click
-        System.Diagnostics.Process.Start(_MainScreenConf.InternetWebSite)
+        ProfilesManagement.Desktop.Open(_MainScreenConf.InternetWebSite)
     End Sub
     Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
-        System.Diagnostics.Process.Start(_MainScreenConf.InternetHelp)
+        ProfilesManagement.Desktop.Open(_MainScreenConf.InternetHelp)
     End Sub
 
 #End Region
@@ -1393,7 +1393,7 @@ Public Class MainScreen
 #End Region
 
     ''' <summary>
-    ''' Each .ex_ file replaces the matching .exe: "LiveUpdate.ex_" deletes "liveupdate.exe" and is
+    ''' Each .ex_ file replaces the matching .exe: "LiveUpdate.ex_" deletes "LiveUpdate.exe" and is
     ''' renamed to "LiveUpdate.exe". Deleting a missing file does not throw.
     ''' </summary>
     Private Sub LastUpdateFixFileNames()
@@ -1402,7 +1402,7 @@ Public Class MainScreen
             Dim extension As String = Path.GetExtension(foundfile).ToLower()
             If extension = ".ex_" Then
                 'In case ther is a newer version we kill it before we rename it!
-                File.Delete(foundfile.ToLower.Replace(".ex_", ".exe"))
+                File.Delete(foundfile.Replace(Path.GetExtension(foundfile), ".exe"))
 
                 Rename(foundfile, foundfile.Replace(Path.GetExtension(foundfile), ".exe"))
                 Updated = True

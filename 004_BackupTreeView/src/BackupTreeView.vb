@@ -453,7 +453,7 @@ Public Class BackupTreeView
                 ' A node that is not a profile is opened as a file under StartupPath\Backups by
                 ' its text. Any failure to start, such as a group node with no such file, is
                 ' ignored.
-                Process.Start(Application.StartupPath.ToString + "\Backups\" + selectedNode.Text)
+                ProfilesManagement.Desktop.Open(Application.StartupPath.ToString + "\Backups\" + selectedNode.Text)
             Catch exc As Exception
             End Try
         End If

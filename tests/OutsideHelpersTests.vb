@@ -1,0 +1,146 @@
+Imports System.IO
+Imports Enumerations = ProfilesManagement.Enumerations
+Imports LogType = ProfilesManagement.Enumerations.LogType
+
+Public Class OutsideHelpersTests
+
+    ''' <summary>
+    ''' General settings whose web addresses all point at the local server.
+    ''' </summary>
+    Private Shared Sub WriteSettings(ByVal Server As LocalServer, ByVal LastChecked As Date)
+        Dim Web As String = "http://" & Server.Address & "/"
+        File.WriteAllLines(Path.Combine(AppFolder, "GeneralConfiguration.dll"), {"[www]", "InternetUpdate = " & Web & "abs.zip", "InternetWebSite = " & Web & "site",
+            "InternetHelp = " & Web & "help", "RssInternetWebSite = " & Web & "rss.html", "UpdateInfoFile = update.ini",
+            "[Update]", "UpdateInterval = 45", "LastUpdateChecked = " & LastChecked.ToString("M/d/yyyy h:mm:ss tt", New Globalization.CultureInfo("en-US"))})
+    End Sub
+
+    Private Shared Function LogLines(ByVal Program As ABS.MainScreen) As List(Of String)
+        Return Find(Of ListView)(Program, "LogMessage").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToList()
+    End Function
+
+    Private Shared Function PopUp(ByVal Title As String) As ToolBox.TaskBarNotifier
+        Return Application.OpenForms.OfType(Of ToolBox.TaskBarNotifier).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = Title)
+    End Function
+
+    Private Shared Sub Tick(ByVal Program As ABS.MainScreen)
+        Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateCheckAtStartAndOnTheTickReadsTheServer()
+        Dim Scratch As String = FreshFolders()
+        Dim Site As String = MakeTree(Path.Combine(Scratch, "site"))
+        File.WriteAllText(Path.Combine(Site, "update.ini"), "9.9.9" & vbCrLf)
+        Dim Server As LocalServer = LocalServer.Web(Site)
+        Try
+            WriteSettings(Server, Now.AddDays(-100))
+            RunProgram(Sub(Program, Boxes)
+                           Assert.NotNull(PopUp("Live Update Available"))
+                           Assert.Contains("There is an newer version of ABS, ready for update process", LogLines(Program))
+                           Assert.Contains("LastUpdateChecked = " & Now.ToString("M/d/yyyy", New Globalization.CultureInfo("en-US")), File.ReadAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll")))
+
+                           File.WriteAllText(Path.Combine(Site, "update.ini"), "1.0.0" & vbCrLf)
+                           Tick(Program)
+                           Assert.Single(LogLines(Program), "There is no new version of ABS at this time")
+
+                           Server.Dispose()
+                           Tick(Program)
+                           Assert.Contains("Update connection Error, Check internet connectivity or firewall state", LogLines(Program))
+                           Assert.Equal(2, LogLines(Program).Where(Function(l) l = "There is no new version of ABS at this time").Count())
+                           Assert.Empty(Boxes.Texts)
+                       End Sub)
+        Finally
+            Server.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateNowAndThePopUpRunTheUpdaterAndTheNextStartRenamesItsFiles()
+        Dim Scratch As String = FreshFolders()
+        Dim Site As String = MakeTree(Path.Combine(Scratch, "site"))
+        File.WriteAllText(Path.Combine(Site, "update.ini"), "9.9.9" & vbCrLf)
+        Dim Package As String = MakeTree(Path.Combine(Scratch, "package"), "Sample.ex_")
+        Compression.ZipFile.CreateFromDirectory(Package, Path.Combine(Site, "abs.zip"))
+        Dim Sample As String = Path.Combine(AppFolder, "Sample.ex_")
+        Using Server As LocalServer = LocalServer.Web(Site)
+            WriteSettings(Server, Now.AddDays(-100))
+            RunProgram(Sub(Program, Boxes)
+                           ClickMenu(Program, "Mnu_Update")
+                           Assert.True(WaitFor(Function() File.Exists(Sample)))
+                           File.Delete(Sample)
+
+                           Dim Notice As ToolBox.TaskBarNotifier = PopUp("Live Update Available")
+                           Invoke(Notice, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, Notice.TextRectangle.X + 2, Notice.TextRectangle.Y + 2, 0))
+                           Assert.True(WaitFor(Function() File.Exists(Sample)))
+                       End Sub)
+        End Using
+        Try
+            RunProgram(Sub(Program, Boxes)
+                           Assert.True(File.Exists(Path.Combine(AppFolder, "Sample.exe")))
+                           Assert.False(File.Exists(Sample))
+                           Assert.Contains("Congratulations! ABS was updated sucessfully to version 1.0.0", Boxes.Texts)
+                       End Sub)
+        Finally
+            File.Delete(Path.Combine(AppFolder, "Sample.exe"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AboutHelpReleaseNotesAndLogFilesReachTheDesktopOpener()
+        Dim Scratch As String = FreshFolders()
+        Dim Opened As String = Path.Combine(Scratch, "opened.log")
+        Dim SearchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppFolder, "..", "..", "..", "..", "stubs")) & ":" & SearchPath)
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Opened)
+        Dim ReleaseNotes As String = Path.Combine(AppFolder, "ReleaseNotes.txt")
+        File.Delete(ReleaseNotes)
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt")
+        WriteProfile("daily", Enumerations.BackUpType.DirectCopy, Source, MakeTree(Path.Combine(Scratch, "dst")))
+        File.WriteAllText(Path.Combine(BackupsFolder, "daily.log"), "log")
+        Try
+            Using Server As LocalServer = LocalServer.Web(Scratch)
+                WriteSettings(Server, Now)
+                RunProgram(Sub(Program, Boxes)
+                               ClickMenu(Program, "MenuItem1")
+                               Assert.Equal("Release notes file missing!", LogLines(Program).Last())
+                               File.WriteAllText(ReleaseNotes, "notes")
+                               ClickMenu(Program, "MenuItem1")
+                               ClickMenu(Program, "Mnu_About")
+                               ClickMenu(Program, "MenuItem5")
+                               Dim Tree As TreeView = Find(Of TreeView)(Program, "BackupTree")
+                               Tree.ExpandAll()
+                               Dim LogNode As TreeNode = Tree.Nodes.Find("daily.log", True)(0)
+                               Invoke(Tree, "OnDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, LogNode.Bounds.X + 5, LogNode.Bounds.Y + 5, 0))
+
+                               Dim Web As String = "http://" & Server.Address & "/"
+                               Assert.True(WaitFor(Function() File.Exists(Opened) AndAlso File.ReadAllLines(Opened).Length = 4))
+                               Assert.Equal({ReleaseNotes, Web & "site", Web & "help", Path.Combine(BackupsFolder, "daily.log")}, File.ReadAllLines(Opened))
+                           End Sub)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PATH", SearchPath)
+            File.Delete(ReleaseNotes)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RssItemOpensItsWindowOnTheConfiguredAddress()
+        Dim Scratch As String = FreshFolders()
+        File.WriteAllText(Path.Combine(Scratch, "rss.html"), "<html><body>news</body></html>")
+        Using Server As LocalServer = LocalServer.Web(Scratch)
+            WriteSettings(Server, Now)
+            RunProgram(Sub(Program, Boxes)
+                           ClickMenu(Program, "RSSfeed")
+                           Dim Address As String = "http://" & Server.Address & "/rss.html"
+                           Dim Window As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "LOADING...   " & Address & "   please wait!!!")
+                           Assert.IsType(Of WebBrowser)(Window.Controls(0))
+                           Window.Close()
+                           Assert.Empty(Boxes.Texts)
+                       End Sub)
+        End Using
+    End Sub
+
+    Private Shared Sub ClickMenu(ByVal Owner As Object, ByVal Item As String)
+        Member(Of MenuItem)(Owner, Item).PerformClick()
+    End Sub
+End Class

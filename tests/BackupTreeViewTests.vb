@@ -48,17 +48,15 @@ Public Class BackupTreeViewTests
             AddHandler View.ProfileToRenamed, Sub(Name) Raised.Add("rename " & Name)
             AddHandler View.ReloadProfilesFromDisk, Sub() Raised.Add("reload")
 
-            Dim Node As TreeNode = Tree.Nodes.Find("dormant.bak", True)(0)
-            Tree.ExpandAll()
-            Invoke(Tree, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, Node.Bounds.X + 5, Node.Bounds.Y + 5, 0))
+            Dim Node As TreeNode = RightClick(View, "dormant.bak")
             Assert.Equal("dormant.bak", View.SelectedProfile)
             Assert.Equal("Enable", Member(Of ToolStripMenuItem)(View, "EnableDisableToolStripMenuItem").Text)
             For Each Item As String In {"RunToolStripMenuItem", "EditToolStripMenuItem", "EnableDisableToolStripMenuItem", "ProfileHealthToolStripMenuItem", "RestoreBackupToolStripMenuItem", "ReloadProfilesToolStripMenuItem"}
-                Member(Of ToolStripMenuItem)(View, Item).PerformClick()
+                ClickMenu(View, Item)
             Next
             Invoke(Tree, "OnAfterLabelEdit", New NodeLabelEditEventArgs(Node, "renamed.bak"))
             Using Answers As New MessageBoxAnswers("Yes")
-                Member(Of ToolStripMenuItem)(View, "DeleteToolStripMenuItem").PerformClick()
+                ClickMenu(View, "DeleteToolStripMenuItem")
             End Using
 
             Assert.Equal({"run dormant.bak", "edit dormant.bak", "enable dormant.bak", "health dormant.bak", "restore dormant.bak", "reload", "rename renamed.bak~dormant.bak", "delete dormant.bak"}, Raised)

@@ -16,6 +16,10 @@ Public Module Helpers
     ''' empty scratch folder for the test.
     ''' </summary>
     Public Function FreshFolders() As String
+        ' Objects of earlier tests are finalized now, while no window draws: libgdiplus does not
+        ' take a font's release on the finalizer thread during other font work.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         If Directory.Exists(BackupsFolder) Then Directory.Delete(BackupsFolder, True)
         Directory.CreateDirectory(BackupsFolder)
         File.Delete(Path.Combine(AppFolder, "GeneralConfiguration.dll"))
@@ -148,6 +152,25 @@ Public Module Helpers
         Return Node
     End Function
 
+    ''' <summary>
+    ''' Clicks a menu item of the main window's menus or of a control's tree menu.
+    ''' </summary>
+    Public Sub ClickMenu(ByVal Owner As Object, ByVal Item As String)
+        Dim Found As Object = Member(Of Object)(Owner, Item)
+        If TypeOf Found Is MenuItem Then CType(Found, MenuItem).PerformClick() Else CType(Found, ToolStripMenuItem).PerformClick()
+    End Sub
+
+    Public Function LogLines(ByVal Program As ABS.MainScreen) As List(Of String)
+        Return Find(Of ListView)(Program, "LogMessage").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToList()
+    End Function
+
+    ''' <summary>
+    ''' One tick of the program's minute timer.
+    ''' </summary>
+    Public Sub Tick(ByVal Program As ABS.MainScreen)
+        Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
+    End Sub
+
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 100)
         Dim Until As Date = Now.AddMilliseconds(Milliseconds)
         Do
@@ -202,8 +225,9 @@ Public Class MessageBoxAnswers
 End Class
 
 ''' <summary>
-''' A real server on 127.0.0.1 and a free port, sharing one folder: Debian's pyftpdlib for FTP (user
-''' "user", password "secret") or Python's own HTTP server.
+''' A real server on 127.0.0.1 and a port that it picks, sharing one folder: Debian's pyftpdlib for
+''' FTP (user "user", password "secret") or Python's own HTTP server. Its output goes to a file,
+''' where it tells its port.
 ''' </summary>
 Public Class LocalServer
     Implements IDisposable
@@ -212,29 +236,25 @@ Public Class LocalServer
     Private ReadOnly Server As Process
 
     Public Shared Function Ftp(ByVal Root As String) As LocalServer
-        Return New LocalServer("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u user -P secret", Root)
+        Return New LocalServer("-m pyftpdlib -i 127.0.0.1 -p 0 -w -d '{0}' -u user -P secret", Root)
     End Function
 
     Public Shared Function Web(ByVal Root As String) As LocalServer
-        Return New LocalServer("-m http.server {0} --bind 127.0.0.1 --directory ""{1}""", Root)
+        Return New LocalServer("-u -m http.server 0 --bind 127.0.0.1 --directory '{0}'", Root)
     End Function
 
     Private Sub New(ByVal Arguments As String, ByVal Root As String)
-        Dim Probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        Probe.Start()
-        Port = CType(Probe.LocalEndpoint, Net.IPEndPoint).Port
-        Probe.Stop()
-        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format(Arguments, Port, Root)) With {.UseShellExecute = False, .RedirectStandardError = True})
-        Server.BeginErrorReadLine()
-        For Attempt As Integer = 1 To 100
-            Try
-                Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port)
-                    Return
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        Dim Output As String = Path.GetTempFileName()
+        Server = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 " & String.Format(Arguments, Root) & " > '" & Output & "' 2>&1""") With {.UseShellExecute = False})
+        Dim Until As Date = Now.AddSeconds(10)
+        Do
+            Threading.Thread.Sleep(50)
+            Dim Found As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(File.ReadAllText(Output), "(?:on 127\.0\.0\.1:| port )(\d+)")
+            If Found.Success Then
+                Port = CInt(Found.Groups(1).Value)
+                Return
+            End If
+        Loop While Now < Until
         Throw New TimeoutException("Server did not start: " & Arguments)
     End Sub
 

@@ -13,14 +13,7 @@ Public Class MainScreenTests
         Return String.Join(",", Tree(Program).Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).Select(Function(n) n.Text).OrderBy(Function(n) n))
     End Function
 
-    Private Shared Sub ClickMenu(ByVal Owner As Object, ByVal Item As String)
-        Dim Found As Object = Member(Of Object)(Owner, Item)
-        If TypeOf Found Is MenuItem Then CType(Found, MenuItem).PerformClick() Else CType(Found, ToolStripMenuItem).PerformClick()
-    End Sub
 
-    Private Shared Function LogLines(ByVal Program As ABS.MainScreen) As List(Of String)
-        Return Find(Of ListView)(Program, "LogMessage").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToList()
-    End Function
 
     <Fact>
     Public Sub StartMakesTheSettingsListsTheProfilesAndRunsTheTimer()
@@ -155,7 +148,7 @@ Public Class MainScreenTests
                        Assert.Contains("later.bak", Schedule)
                        Assert.DoesNotContain("off.bak", Schedule)
 
-                       Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
+                       Tick(Program)
                        Assert.Equal("a.txt", ListTree(Path.Combine(Scratch, "dst", "src")))
                        Assert.Equal("", ListTree(Path.Combine(Scratch, "dst2", "src2")))
 
@@ -318,6 +311,9 @@ Public Class MainScreenTests
         Dim Scratch As String = FreshFolders()
         Dim Here As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = Scratch
+        ' The question is asked on a pool thread, which must not keep a message-loop context: the
+        ' web requests of later tests in this process would wait on it.
+        WindowsFormsSynchronizationContext.AutoInstall = False
         Try
             MakeTree(Path.Combine(Scratch, "E:", "Backup", "data"))
             WriteProfile("usb", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "data"), "a.txt", "sub/b.txt"), "E:\Backup")
@@ -336,6 +332,7 @@ Public Class MainScreenTests
                        End Sub)
         Finally
             Environment.CurrentDirectory = Here
+            WindowsFormsSynchronizationContext.AutoInstall = True
         End Try
     End Sub
 

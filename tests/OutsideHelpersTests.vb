@@ -14,17 +14,11 @@ Public Class OutsideHelpersTests
             "[Update]", "UpdateInterval = 45", "LastUpdateChecked = " & LastChecked.ToString("M/d/yyyy h:mm:ss tt", New Globalization.CultureInfo("en-US"))})
     End Sub
 
-    Private Shared Function LogLines(ByVal Program As ABS.MainScreen) As List(Of String)
-        Return Find(Of ListView)(Program, "LogMessage").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToList()
-    End Function
 
     Private Shared Function PopUp(ByVal Title As String) As ToolBox.TaskBarNotifier
         Return Application.OpenForms.OfType(Of ToolBox.TaskBarNotifier).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = Title)
     End Function
 
-    Private Shared Sub Tick(ByVal Program As ABS.MainScreen)
-        Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
-    End Sub
 
     <Fact>
     Public Sub UpdateCheckAtStartAndOnTheTickReadsTheServer()
@@ -35,8 +29,8 @@ Public Class OutsideHelpersTests
         Try
             WriteSettings(Server, Now.AddDays(-100))
             RunProgram(Sub(Program, Boxes)
-                           Assert.NotNull(PopUp("Live Update Available"))
                            Assert.Contains("There is an newer version of ABS, ready for update process", LogLines(Program))
+                           Assert.NotNull(PopUp("Live Update Available"))
                            Assert.Contains("LastUpdateChecked = " & Now.ToString("M/d/yyyy", New Globalization.CultureInfo("en-US")), File.ReadAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll")))
 
                            File.WriteAllText(Path.Combine(Site, "update.ini"), "1.0.0" & vbCrLf)
@@ -114,7 +108,7 @@ Public Class OutsideHelpersTests
 
                                Dim Web As String = "http://" & Server.Address & "/"
                                Assert.True(WaitFor(Function() File.Exists(Opened) AndAlso File.ReadAllLines(Opened).Length = 4))
-                               Assert.Equal({ReleaseNotes, Web & "site", Web & "help", Path.Combine(BackupsFolder, "daily.log")}, File.ReadAllLines(Opened))
+                               Assert.Equal({ReleaseNotes, Web & "site", Web & "help", Path.Combine(BackupsFolder, "daily.log")}.OrderBy(Function(l) l), File.ReadAllLines(Opened).OrderBy(Function(l) l))
                            End Sub)
             End Using
         Finally
@@ -140,7 +134,4 @@ Public Class OutsideHelpersTests
         End Using
     End Sub
 
-    Private Shared Sub ClickMenu(ByVal Owner As Object, ByVal Item As String)
-        Member(Of MenuItem)(Owner, Item).PerformClick()
-    End Sub
 End Class

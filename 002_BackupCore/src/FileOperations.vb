@@ -42,16 +42,14 @@ Public Class FileOperations
     ''' <summary>
     ''' Runs one action, then reports Done, or the failure with the reason.
     ''' </summary>
-    Private Function Act(ByVal Done As String, ByVal Type As LogType, ByVal Action As Action) As Boolean
+    Private Sub Act(ByVal Done As String, ByVal Type As LogType, ByVal Action As Action)
         Try
             Action()
             RaiseEvent BackupEventAlert(Done, Type)
-            Return True
         Catch ex As Exception
             RaiseEvent BackupEventAlert("Failed - " & Done & ": " & ex.Message, LogType.ErrorEvent)
-            Return False
         End Try
-    End Function
+    End Sub
 
 #Region "Backup"
 

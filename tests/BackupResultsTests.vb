@@ -19,15 +19,6 @@ Public Class BackupResultsTests
         Return Grid.Rows.Cast(Of TreeGridNode).Select(Function(n) New String("-"c, n.Level) & CStr(n.Cells(1).Value) & "|" & CStr(n.Cells(2).Value) & "|" & (Convert.ToString(n.Cells(3).Value) <> "").ToString()).ToArray()
     End Function
 
-    Private Shared Function Row(ByVal Grid As TreeGridView, ByVal Name As String) As TreeGridNode
-        Return Grid.Rows.Cast(Of TreeGridNode).First(Function(n) CStr(n.Cells(1).Value) = Name)
-    End Function
-
-    Private Shared Sub ClickCheckBox(ByVal Grid As TreeGridView, ByVal Node As TreeGridNode)
-        Invoke(Grid, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, Node.Index, 2, 2, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
-        Invoke(Grid, "OnCellContentClick", New DataGridViewCellEventArgs(0, Node.Index))
-    End Sub
-
     <Fact>
     Public Sub DirectCopyRestoreListsTheBackupAndExpandsAFolderOnce()
         Dim Scratch As String = FreshFolders()

@@ -171,6 +171,21 @@ Public Module Helpers
         Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
     End Sub
 
+    ''' <summary>
+    ''' The shown row of a restore window's tree grid with that name.
+    ''' </summary>
+    Public Function Row(ByVal Grid As AdvancedDataGridView.TreeGridView, ByVal Name As String) As AdvancedDataGridView.TreeGridNode
+        Return Grid.Rows.Cast(Of AdvancedDataGridView.TreeGridNode).First(Function(n) CStr(n.Cells(1).Value) = Name)
+    End Function
+
+    ''' <summary>
+    ''' Clicks a row's check box, as a user selects the row and clicks its box.
+    ''' </summary>
+    Public Sub ClickCheckBox(ByVal Grid As AdvancedDataGridView.TreeGridView, ByVal Node As AdvancedDataGridView.TreeGridNode)
+        Invoke(Grid, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, Node.Index, 2, 2, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+        Invoke(Grid, "OnCellContentClick", New DataGridViewCellEventArgs(0, Node.Index))
+    End Sub
+
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 100)
         Dim Until As Date = Now.AddMilliseconds(Milliseconds)
         Do

@@ -159,12 +159,6 @@ Public Class MainScreenTests
                    End Sub)
     End Sub
 
-    Private Shared Sub Check(ByVal Grid As AdvancedDataGridView.TreeGridView, ByVal Name As String)
-        Dim Node As AdvancedDataGridView.TreeGridNode = Grid.Rows.Cast(Of AdvancedDataGridView.TreeGridNode).First(Function(n) CStr(n.Cells(1).Value) = Name)
-        Invoke(Grid, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, Node.Index, 2, 2, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
-        Invoke(Grid, "OnCellContentClick", New DataGridViewCellEventArgs(0, Node.Index))
-    End Sub
-
     ''' <summary>
     ''' Picks Restore in the tree menu, checks the named rows in the restore window and presses OK.
     ''' </summary>
@@ -174,7 +168,7 @@ Public Class MainScreenTests
         Dim Window As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "from -> " & Profile & "(Destination)")
         Dim Grid As AdvancedDataGridView.TreeGridView = Find(Of AdvancedDataGridView.TreeGridView)(Window, "TreeGrid")
         For Each Name As String In Names
-            Check(Grid, Name)
+            ClickCheckBox(Grid, Row(Grid, Name))
         Next
         Find(Of Button)(Window, "ok").PerformClick()
     End Sub

@@ -105,6 +105,18 @@ Public Class ProfilesManagementTests
     End Sub
 
     <Fact>
+    Public Sub WeeklyRunsTodayWhileItsTimeIsAheadAndAWeekOnOnceItHasPassed()
+        Dim Clock As New Globalization.CultureInfo("en-US")
+        Dim Ahead As Date = Now.AddHours(2)
+        Assert.InRange(NewSchedule(Enumerations.BackUpFrequency.Weekly, Ahead.ToString("h:mm tt", Clock), CType(Ahead.DayOfWeek, Enumerations.Days)).GetProfileCountDown(), 118, 120)
+
+        Dim Passed As Date = Now.AddMinutes(-90)
+        Dim Weekly As BackupProfileSchedule = NewSchedule(Enumerations.BackUpFrequency.Weekly, Passed.ToString("h:mm tt", Clock), CType(Passed.DayOfWeek, Enumerations.Days))
+        Assert.InRange(Weekly.GetProfileCountDown(), 7 * 1440 - 92, 7 * 1440 - 90)
+        Assert.False(Weekly.IsTimePassed())
+    End Sub
+
+    <Fact>
     Public Sub ScheduleHealthNamesWhatIsMissing()
         Assert.Equal(Enumerations.ProfileHealth.Good, NewSchedule(Enumerations.BackUpFrequency.Yearly, "10:00 AM", Enumerations.Days.Friday, "2", Enumerations.Months.May).IsScheduleHealthy())
         Assert.Equal(Enumerations.ProfileHealth.MissingFrequency, NewSchedule(0, "10:00 AM").IsScheduleHealthy())

@@ -63,8 +63,8 @@ Public Class BackupProfileSchedule
             Case Enumerations.BackUpFrequency.Weekly
 
 
-                ' On the scheduled weekday this returns today at the schedule time, whether or not
-                ' that time has passed.
+                ' On the scheduled weekday this returns today while the schedule time is still
+                ' ahead, otherwise the same day next week.
                 TargetDate = CStr(GetNextWeekDay(Me.DayOfTheWeek, InitialDate))
                 ScheduleFormatted = "Weekly Every " & System.Enum.GetName(GetType(Enumerations.Days), Me.DayOfTheWeek) & " @" & Time
 
@@ -214,6 +214,8 @@ Public Class BackupProfileSchedule
                 AdjustedDate = DateAdd(DateInterval.Day, 7 + Diiferential, DateInf)
             End If
 
+        ElseIf DateDiff(DateInterval.Second, DateInf, GetNowTime("")) >= 0 Then
+            AdjustedDate = DateAdd(DateInterval.Day, 7, DateInf)
         End If
 
         Return AdjustedDate

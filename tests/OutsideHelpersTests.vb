@@ -21,7 +21,7 @@ Public Class OutsideHelpersTests
 
 
     <Fact>
-    Public Sub UpdateCheckAtStartAndOnTheTickReadsTheServer()
+    Public Sub UpdateCheckAsksTheServerOnceWhenDueAndTellsWhatItHas()
         Dim Scratch As String = FreshFolders()
         Dim Site As String = MakeTree(Path.Combine(Scratch, "site"))
         File.WriteAllText(Path.Combine(Site, "update.ini"), "9.9.9" & vbCrLf)
@@ -33,14 +33,18 @@ Public Class OutsideHelpersTests
                            Assert.NotNull(PopUp("Live Update Available"))
                            Assert.Contains("LastUpdateChecked = " & Now.ToString("M/d/yyyy", New Globalization.CultureInfo("en-US")), File.ReadAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll")))
 
-                           File.WriteAllText(Path.Combine(Site, "update.ini"), "1.0.0" & vbCrLf)
                            Tick(Program)
-                           Assert.Single(LogLines(Program), "There is no new version of ABS at this time")
+                           Assert.Single(LogLines(Program), "Yes! ABS is searching the web for updates!")
+                       End Sub)
 
-                           Server.Dispose()
-                           Tick(Program)
+            File.WriteAllText(Path.Combine(Site, "update.ini"), "1.0.0" & vbCrLf)
+            WriteSettings(Server, Now.AddDays(-100))
+            RunProgram(Sub(Program, Boxes) Assert.Contains("There is no new version of ABS at this time", LogLines(Program)))
+
+            Server.Dispose()
+            WriteSettings(Server, Now.AddDays(-100))
+            RunProgram(Sub(Program, Boxes)
                            Assert.Contains("Update connection Error, Check internet connectivity or firewall state", LogLines(Program))
-                           Assert.Equal(2, LogLines(Program).Where(Function(l) l = "There is no new version of ABS at this time").Count())
                            Assert.Empty(Boxes.Texts)
                        End Sub)
         Finally

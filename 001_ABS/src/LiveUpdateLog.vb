@@ -67,8 +67,6 @@ Public Class LiveUpdateLog
         Try
             ' True only when more than CheckInterval whole days have passed. For example, with 45
             ' it first returns True on day 46. A date that cannot be parsed gives False.
-            ' LastUpdateCheck is the value read at construction, and WriteLastUpdateChecked does
-            ' not refresh it.
             If Not DateDiff(DateInterval.Day, CDate(LastUpdateCheck), GetNowTime) > CheckInterval Then
 
             Else
@@ -113,6 +111,7 @@ Public Class LiveUpdateLog
         source = New IniConfigSource(PathToFile)
         source.Configs("Update").Set("LastUpdateChecked", DateToWrite)
         source.Save(PathToFile)
+        LastUpdateCheck = DateToWrite
         RaiseEvent BackupEventAlert("Last Update check registered @" & GetNowTime.ToString, ProfilesManagement.Enumerations.LogType.Success)
 
     End Sub

@@ -262,6 +262,7 @@ Public Class MainScreenTests
                        Assert.False(File.Exists(Path.Combine(BackupsFolder, "renamed.bak")))
                        Assert.False(File.Exists(Path.Combine(BackupsFolder, "renamed.scn")))
                        Assert.Equal("live.bak", ProfileNames(Program))
+                       Assert.Equal("Run", Find(Of Button)(Program, "ProfileRun").Text)
 
                        TreeMenu(Program, "", "SortByFrequencyToolStripMenuItem")
                        Assert.Equal("live.bak", Tree(Program).Nodes(0).Nodes("Other").Nodes(0).Text)

@@ -93,8 +93,8 @@ Public Class OutsideHelpersTests
         Dim ReleaseNotes As String = Path.Combine(AppFolder, "ReleaseNotes.txt")
         File.Delete(ReleaseNotes)
         Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt")
-        WriteProfile("daily", Enumerations.BackUpType.DirectCopy, Source, MakeTree(Path.Combine(Scratch, "dst")))
-        File.WriteAllText(Path.Combine(BackupsFolder, "daily.log"), "log")
+        WriteProfile("Daily", Enumerations.BackUpType.DirectCopy, Source, MakeTree(Path.Combine(Scratch, "dst")))
+        File.WriteAllText(Path.Combine(BackupsFolder, "Daily.log"), "log")
         Try
             Using Server As LocalServer = LocalServer.Web(Scratch)
                 WriteSettings(Server, Now)
@@ -107,12 +107,12 @@ Public Class OutsideHelpersTests
                                ClickMenu(Program, "MenuItem5")
                                Dim Tree As TreeView = Find(Of TreeView)(Program, "BackupTree")
                                Tree.ExpandAll()
-                               Dim LogNode As TreeNode = Tree.Nodes.Find("daily.log", True)(0)
+                               Dim LogNode As TreeNode = Tree.Nodes.Find("Daily.log", True)(0)
                                Invoke(Tree, "OnDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, LogNode.Bounds.X + 5, LogNode.Bounds.Y + 5, 0))
 
                                Dim Web As String = "http://" & Server.Address & "/"
                                Assert.True(WaitFor(Function() File.Exists(Opened) AndAlso File.ReadAllLines(Opened).Length = 4))
-                               Assert.Equal({ReleaseNotes, Web & "site", Web & "help", Path.Combine(BackupsFolder, "daily.log")}.OrderBy(Function(l) l), File.ReadAllLines(Opened).OrderBy(Function(l) l))
+                               Assert.Equal({ReleaseNotes, Web & "site", Web & "help", Path.Combine(BackupsFolder, "Daily.log")}.OrderBy(Function(l) l), File.ReadAllLines(Opened).OrderBy(Function(l) l))
                            End Sub)
             End Using
         Finally

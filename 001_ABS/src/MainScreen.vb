@@ -1107,6 +1107,7 @@ Public Class MainScreen
         LoadProfilesInMemory()
         UpdateScheduleLog()
 
+        ScreenMode = MainScreenMode.PrepareToRest
         ScreenMode = MainScreenMode.Resting
         ComputeEnableRunButton()
     End Sub

@@ -26,10 +26,10 @@ Module Subs
         ' Outside advanced mode, the file system is never touched.
         If _DisplayAdvance = False Then Return ""
         AppPath = Application.StartupPath
-        ' Lowercasing first lets ".BAK" match too. Every ".bak" is replaced, so "Daily.BAK"
-        ' with ".log" gives "daily.log". A name without ".bak" is checked lowercased.
-        If System.IO.File.Exists(AppPath & "\Backups\" & ProfileName.ToLower.Replace(".bak", Extension).ToString) Then
-            CheckFileExist = ProfileName.ToLower.Replace(".bak", Extension).ToString
+        ' Names keep their case, as file names do: "Daily.bak" with ".log" gives "Daily.log".
+        ' Every ".bak" is replaced, and a name without ".bak" is checked as it is.
+        If System.IO.File.Exists(AppPath & "\Backups\" & ProfileName.Replace(".bak", Extension).ToString) Then
+            CheckFileExist = ProfileName.Replace(".bak", Extension).ToString
         Else
             CheckFileExist = ""
         End If

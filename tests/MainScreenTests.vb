@@ -332,7 +332,7 @@ Public Class MainScreenTests
     End Sub
 
     <Fact>
-    Public Sub LogLevelFiltersTheTitleClearsAndTheBadgeAcknowledges()
+    Public Sub LogLevelFiltersTheTitleAndGroupIconClearAndTheBadgeAcknowledges()
         FreshFolders()
         RunProgram(Sub(Program, Boxes)
                        Dim Level As HScrollBar = Find(Of HScrollBar)(Program, "LogFileDetailLevel")
@@ -350,8 +350,11 @@ Public Class MainScreenTests
 
                        Program.LogIt("a warning", LogType.Warning)
                        Assert.NotNull(Find(Of PictureBox)(Program, "BackupIcon").Image)
+                       Boxes.Enqueue("No")
+                       Invoke(Find(Of PictureBox)(Find(Of Controls.CustomGroupBox)(Program, "BoxLogFile"), "GroupImage"), "OnClick", EventArgs.Empty)
+                       Assert.Equal("Do you want to clear the Events log messages", Boxes.Texts.Last())
                        Boxes.Enqueue("Yes")
-                       Invoke(Find(Of PictureBox)(Program, "BackupIcon"), "OnClick", EventArgs.Empty)
+                       Invoke(Find(Of PictureBox)(Find(Of Controls.CustomGroupBox)(Program, "BoxLogFile"), "GroupBadge"), "OnClick", EventArgs.Empty)
                        Assert.Equal("Do you want to clear the Events Notifications?", Boxes.Texts.Last())
                        Assert.Null(Find(Of PictureBox)(Program, "BackupIcon").Image)
                    End Sub)
@@ -389,6 +392,13 @@ Public Class MainScreenTests
                        ClickMenu(Program, "Mnu_PauseRestart")
                        Assert.False(Clock.Enabled)
                        Assert.False(Program.Visible)
+                       Dim Tray As NotifyIcon = Member(Of NotifyIcon)(Member(Of ABS.TaskBarIcon)(Program, "_TaskBarNotify"), "Tray")
+                       For Each Button As MouseButtons In {MouseButtons.Right, MouseButtons.Left}
+                           ' A click on the tray icon comes as Click, then MouseClick with its button.
+                           Invoke(Tray, "OnClick", EventArgs.Empty)
+                           Invoke(Tray, "OnMouseClick", New MouseEventArgs(Button, 1, 0, 0, 0))
+                           Assert.Equal(Button = MouseButtons.Left, Program.Visible)
+                       Next
                        ClickMenu(Program, "Mnu_PauseRestart")
                        Assert.True(Clock.Enabled)
 

@@ -861,7 +861,7 @@ Public Class MainScreen
 
     Private Sub AcknoledgeWarnings(ByVal ItemClicked As CustomGroupBox.TitleControl) Handles BoxLogFile.TitleClicked
         Dim response As MsgBoxResult
-        If ItemClicked = CustomGroupBox.TitleControl.GroupImage Then
+        If ItemClicked = CustomGroupBox.TitleControl.GroupBadge Then
             If ScreenMode = MainScreenMode.Resting Then Exit Sub
             response = MsgBox("Do you want to clear the Events Notifications?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "Notification Acknoledge")
             If response = MsgBoxResult.Yes Then ScreenMode = MainScreenMode.Resting
@@ -873,7 +873,7 @@ Public Class MainScreen
 
     Private Sub BackupBadgeIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackupIcon.Click
 
-        Call AcknoledgeWarnings(CustomGroupBox.TitleControl.GroupImage)
+        Call AcknoledgeWarnings(CustomGroupBox.TitleControl.GroupBadge)
 
     End Sub
 

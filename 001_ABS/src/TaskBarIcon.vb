@@ -47,8 +47,11 @@ Public Class TaskBarIcon
         Tray.ShowBalloonTip(Seconds * 1000, Title, Text, If(IconType = enumIconType.ICON_WARNING, ToolTipIcon.Warning, ToolTipIcon.Info))
     End Sub
 
-    Private Sub Tray_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Tray.Click
-        RaiseEvent Click(Me, e)
+    ''' <summary>
+    ''' Only the left button's click is handed on: the right button opens the tray menu.
+    ''' </summary>
+    Private Sub Tray_Click(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Tray.MouseClick
+        If e.Button = MouseButtons.Left Then RaiseEvent Click(Me, e)
     End Sub
 
     Private Sub Tray_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles Tray.DoubleClick

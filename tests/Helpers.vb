@@ -104,11 +104,19 @@ Public Module Helpers
             Field.SetValue(Nothing, Activator.CreateInstance(Field.PropertyType))
         Next
         Dim Starter As New Timer With {.Interval = 100}
+        Dim Deadline As Date = Now.AddSeconds(30)
         Using Boxes As New MessageBoxAnswers
             AddHandler Starter.Tick,
                 Sub()
                     Dim Program As ABS.MainScreen = Application.OpenForms.OfType(Of ABS.MainScreen).FirstOrDefault(Function(f) f.Visible)
-                    If Program Is Nothing OrElse Not Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled Then Return
+                    If Program Is Nothing OrElse Not Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled Then
+                        If Now < Deadline Then Return
+                        ' A start that stops half way never starts the minute timer.
+                        Starter.Stop()
+                        Failure = New TimeoutException("The program did not start whole")
+                        Application.ExitThread()
+                        Return
+                    End If
                     Starter.Stop()
                     Try
                         Steps(Program, Boxes)

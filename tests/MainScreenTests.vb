@@ -292,6 +292,29 @@ Public Class MainScreenTests
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LiveSyncProfileWithAMissingFolderStaysListedAndIsWatchedOnceTheFolderIsThere()
+        Dim Scratch As String = FreshFolders()
+        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        Dim Source As String = Path.Combine(Scratch, "later")
+        Dim Mirror As String = MakeTree(Path.Combine(Scratch, "mirror"))
+        WriteProfile("waiting", Enumerations.BackUpType.SyncOnlySource, Source, Mirror, Sub(p) p._Schedule.Time = "4:00 AM")
+        WriteProfile("due", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src"), "a.txt"), MakeTree(Path.Combine(Scratch, "dst")),
+                     Sub(p) p._Schedule.Time = Now.AddMinutes(1).ToString("h:mm tt", New Globalization.CultureInfo("en-US")))
+
+        RunProgram(Sub(Program, Boxes)
+                       Assert.Equal("due.bak,waiting.bak", ProfileNames(Program))
+                       Assert.Contains("Live Sync folder not found (monitor off)" & Source, LogLines(Program))
+                       Tick(Program)
+                       Assert.Equal("a.txt", ListTree(Path.Combine(Scratch, "dst", "src")))
+
+                       MakeTree(Source)
+                       TreeMenu(Program, "", "ReloadProfilesToolStripMenuItem")
+                       File.WriteAllText(Path.Combine(Source, "new.txt"), "1")
+                       Assert.True(WaitFor(Function() File.Exists(Path.Combine(Mirror, "later", "new.txt"))))
+                   End Sub)
+    End Sub
+
     ''' <summary>
     ''' The device-change message that Windows sends for a drive letter (537 with a volume mask).
     ''' </summary>

@@ -25,10 +25,6 @@ Public Class FileWatcher
     End Sub
 
     ''' <summary>
-    ''' Starts mirroring the watched folder onto the paired one, with this class's Filter and
-    ''' IncludeSubDir. The watcher is kept in SyncFolders under the watched path.
-    ''' </summary>
-    ''' <summary>
     ''' Hands the watchers' events to the handlers one at a time, in the order they come, as
     ''' the handlers expect: a runtime that raises each event on its own thread would otherwise
     ''' find FileWatcherBusy set and drop events that come together, such as the two of a rename.
@@ -59,8 +55,17 @@ Public Class FileWatcher
     End Class
     Private OneEventAtATime As New SerialEvents
 
+    ''' <summary>
+    ''' Starts mirroring the watched folder onto the paired one, with this class's Filter and
+    ''' IncludeSubDir. The watcher is kept in SyncFolders under the watched path.
+    ''' A watched folder that is not there is reported, and no watcher is started for it.
+    ''' </summary>
     Public Sub ActivateSyncPath(ByVal Path As String, ByVal PairedPath As String, ByVal FolderType As ActiveFolder.ActiveFolderType)
         If SyncFolders.ContainsPath(Path) Then Exit Sub
+        If Not Directory.Exists(Path) Then
+            RaiseEvent BackupEventAlert("Live Sync folder not found (monitor off)" & Path, ProfilesManagement.Enumerations.LogType.Warning)
+            Exit Sub
+        End If
         Dim ActivePath As New ActiveFolder(Path, PairedPath, FolderType)
         ActivePath.Folder = New FileSystemWatcher(Path, Filter)
         ActivePath.Folder.IncludeSubdirectories = IncludeSubDir

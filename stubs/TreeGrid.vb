@@ -187,15 +187,32 @@ Namespace AdvancedDataGridView
             Return CType(OwningColumn, TreeGridColumn).DefaultNodeImage
         End Function
 
+        ''' <summary>
+        ''' The room before the text: the indent with the glyph, then the image.
+        ''' </summary>
+        Private Function TextLeft() As Integer
+            Dim Image As Image = NodeImage()
+            Return (Node.Level + 1) * IndentWidth + If(Image Is Nothing, 0, Image.Width + 2)
+        End Function
+
+        ''' <summary>
+        ''' Wide enough for the text after its indent, glyph and image, so that a column sized to
+        ''' its cells shows each name whole.
+        ''' </summary>
+        Protected Overrides Function GetPreferredSize(ByVal graphics As Graphics, ByVal cellStyle As DataGridViewCellStyle, ByVal rowIndex As Integer, ByVal constraintSize As Size) As Size
+            Dim Preferred As Size = MyBase.GetPreferredSize(graphics, cellStyle, rowIndex, constraintSize)
+            If Node Is Nothing Then Return Preferred
+            Return New Size(Preferred.Width + TextLeft(), Preferred.Height)
+        End Function
+
         Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, ByVal cellState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, ByVal advancedBorderStyle As DataGridViewAdvancedBorderStyle, ByVal paintParts As DataGridViewPaintParts)
             If Node Is Nothing Then
                 MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
                 Return
             End If
             Dim Image As Image = NodeImage()
-            Dim TextLeft As Integer = (Node.Level + 1) * IndentWidth + If(Image Is Nothing, 0, Image.Width + 2)
             Dim Style As DataGridViewCellStyle = cellStyle.Clone()
-            Style.Padding = New Padding(TextLeft, Style.Padding.Top, Style.Padding.Right, Style.Padding.Bottom)
+            Style.Padding = New Padding(TextLeft(), Style.Padding.Top, Style.Padding.Right, Style.Padding.Bottom)
             MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, Style, advancedBorderStyle, paintParts)
 
             Dim Glyph As Rectangle = GlyphBounds(cellBounds)
@@ -229,8 +246,12 @@ Namespace AdvancedDataGridView
 
         Public Property DefaultNodeImage As Image
 
+        ''' <summary>
+        ''' The tree column shows the nodes' names and can't be edited.
+        ''' </summary>
         Public Sub New()
             CellTemplate = New TreeGridCell
+            [ReadOnly] = True
         End Sub
 
         Public Overrides Function Clone() As Object

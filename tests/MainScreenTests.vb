@@ -13,7 +13,14 @@ Public Class MainScreenTests
         Return String.Join(",", Tree(Program).Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).Select(Function(n) n.Text).OrderBy(Function(n) n))
     End Function
 
-
+    ''' <summary>
+    ''' A schedule time that the next minute tick finds due. Near a minute's end it first waits
+    ''' for the next minute, so that the time does not pass before the tick.
+    ''' </summary>
+    Private Shared Function DueAtTheNextTick() As String
+        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        Return Now.AddMinutes(1).ToString("h:mm tt", New Globalization.CultureInfo("en-US"))
+    End Function
 
     <Fact>
     Public Sub StartMakesTheSettingsListsTheProfilesAndRunsTheTimer()
@@ -136,9 +143,8 @@ Public Class MainScreenTests
     <Fact>
     Public Sub DueProfileRunsOnTheTickAndTheScheduleListsTheHealthyOnes()
         Dim Scratch As String = FreshFolders()
-        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Dim Clock As New Globalization.CultureInfo("en-US")
-        WriteProfile("due", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src"), "a.txt"), MakeTree(Path.Combine(Scratch, "dst")), Sub(p) p._Schedule.Time = Now.AddMinutes(1).ToString("h:mm tt", Clock))
+        WriteProfile("due", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src"), "a.txt"), MakeTree(Path.Combine(Scratch, "dst")), Sub(p) p._Schedule.Time = DueAtTheNextTick())
         WriteProfile("later", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src2")), MakeTree(Path.Combine(Scratch, "dst2")), Sub(p) p._Schedule.Time = Now.AddHours(2).ToString("h:mm tt", Clock))
         WriteProfile("off", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src3")), MakeTree(Path.Combine(Scratch, "dst3")), Sub(p) p._ProfileEnabled = False)
 
@@ -295,12 +301,11 @@ Public Class MainScreenTests
     <Fact>
     Public Sub LiveSyncProfileWithAMissingFolderStaysListedAndIsWatchedOnceTheFolderIsThere()
         Dim Scratch As String = FreshFolders()
-        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Dim Source As String = Path.Combine(Scratch, "later")
         Dim Mirror As String = MakeTree(Path.Combine(Scratch, "mirror"))
         WriteProfile("waiting", Enumerations.BackUpType.SyncOnlySource, Source, Mirror, Sub(p) p._Schedule.Time = "4:00 AM")
         WriteProfile("due", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "src"), "a.txt"), MakeTree(Path.Combine(Scratch, "dst")),
-                     Sub(p) p._Schedule.Time = Now.AddMinutes(1).ToString("h:mm tt", New Globalization.CultureInfo("en-US")))
+                     Sub(p) p._Schedule.Time = DueAtTheNextTick())
 
         RunProgram(Sub(Program, Boxes)
                        Assert.Equal("due.bak,waiting.bak", ProfileNames(Program))

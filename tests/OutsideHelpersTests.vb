@@ -14,11 +14,9 @@ Public Class OutsideHelpersTests
             "[Update]", "UpdateInterval = 45", "LastUpdateChecked = " & LastChecked.ToString("M/d/yyyy h:mm:ss tt", New Globalization.CultureInfo("en-US"))})
     End Sub
 
-
     Private Shared Function PopUp(ByVal Title As String) As ToolBox.TaskBarNotifier
         Return Application.OpenForms.OfType(Of ToolBox.TaskBarNotifier).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = Title)
     End Function
-
 
     <Fact>
     Public Sub UpdateCheckAsksTheServerOnceWhenDueAndTellsWhatItHas()
@@ -137,5 +135,4 @@ Public Class OutsideHelpersTests
                        End Sub)
         End Using
     End Sub
-
 End Class

@@ -188,10 +188,9 @@ Namespace AdvancedDataGridView
         End Function
 
         ''' <summary>
-        ''' The room before the text: the indent with the glyph, then the image.
+        ''' The room before the text: the indent with the glyph, then the node's image.
         ''' </summary>
-        Private Function TextLeft() As Integer
-            Dim Image As Image = NodeImage()
+        Private Function TextLeft(ByVal Image As Image) As Integer
             Return (Node.Level + 1) * IndentWidth + If(Image Is Nothing, 0, Image.Width + 2)
         End Function
 
@@ -202,7 +201,7 @@ Namespace AdvancedDataGridView
         Protected Overrides Function GetPreferredSize(ByVal graphics As Graphics, ByVal cellStyle As DataGridViewCellStyle, ByVal rowIndex As Integer, ByVal constraintSize As Size) As Size
             Dim Preferred As Size = MyBase.GetPreferredSize(graphics, cellStyle, rowIndex, constraintSize)
             If Node Is Nothing Then Return Preferred
-            Return New Size(Preferred.Width + TextLeft(), Preferred.Height)
+            Return New Size(Preferred.Width + TextLeft(NodeImage()), Preferred.Height)
         End Function
 
         Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, ByVal cellState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, ByVal advancedBorderStyle As DataGridViewAdvancedBorderStyle, ByVal paintParts As DataGridViewPaintParts)
@@ -212,7 +211,7 @@ Namespace AdvancedDataGridView
             End If
             Dim Image As Image = NodeImage()
             Dim Style As DataGridViewCellStyle = cellStyle.Clone()
-            Style.Padding = New Padding(TextLeft(), Style.Padding.Top, Style.Padding.Right, Style.Padding.Bottom)
+            Style.Padding = New Padding(TextLeft(Image), Style.Padding.Top, Style.Padding.Right, Style.Padding.Bottom)
             MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, Style, advancedBorderStyle, paintParts)
 
             Dim Glyph As Rectangle = GlyphBounds(cellBounds)

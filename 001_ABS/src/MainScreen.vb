@@ -343,6 +343,7 @@ Public Class MainScreen
             stuffHolder = ""
         Next
 
+        ScheduleLog.SelectionLength = 0
         ScheduleLog.Text = ScheduleContent
         BoxSchedule.TipToolGroupIcon = "Upcoming Scheduled Backup" & vbCrLf & _BackupProfiles.GetNextScheduledProfiles(CByte(_MainScreenConf.MaxDisplayedSchedule))
     End Sub

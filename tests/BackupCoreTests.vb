@@ -94,12 +94,21 @@ Public Class BackupCoreTests
         End Using
         Assert.Equal("a.txt sub/b.txt", ListTree(Source))
         Assert.Equal("sub/b.txt", File.ReadAllText(Path.Combine(Source, "sub", "b.txt")))
+
+        ' A backup file that does not decrypt is reported, and leaves no broken file behind.
+        File.WriteAllText(Path.Combine(Destination, "src", "a.txt.enc"), "damaged")
+        File.Delete(Path.Combine(Source, "a.txt"))
+        Using Boxes As New MessageBoxAnswers
+            Call New Exposed(Profile).RestoreIncrementalBackup(New ArrayList From {Path.Combine(Destination, "src", "a.txt.enc")})
+            Assert.Single(Boxes.Texts, Function(t) t.StartsWith("ABS engine RestoreIncrementalBackup failed"))
+        End Using
+        Assert.Equal("sub/b.txt", ListTree(Source))
     End Sub
 
     <Fact>
     Public Sub RestoreCopiesThePickedFilesAndFoldersBack()
         Dim Scratch As String = FreshFolders()
-        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "b.txt", "sub/c.txt", "sub/deep/d.txt")
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "a.txt", "b.txt", "sub/c.txt", "sub/deep/d.txt", ".hidden/e.txt")
         Dim Destination As String = Directory.CreateDirectory(Path.Combine(Scratch, "dst")).FullName
         Dim Profile As BackupProfileExposed = WriteProfile("plain", Enumerations.BackUpType.DirectCopy, Source, Destination)
         RunBackup(Profile)
@@ -107,10 +116,10 @@ Public Class BackupCoreTests
         Directory.CreateDirectory(Source)
 
         Using Boxes As New MessageBoxAnswers
-            Call New Exposed(Profile).RestoreIncrementalBackup(New ArrayList From {Path.Combine(Destination, "src", "b.txt"), Path.Combine(Destination, "src", "sub")})
+            Call New Exposed(Profile).RestoreIncrementalBackup(New ArrayList From {Path.Combine(Destination, "src", "b.txt"), Path.Combine(Destination, "src", "sub"), Path.Combine(Destination, "src", ".hidden")})
             Assert.Empty(Boxes.Texts)
         End Using
-        Assert.Equal("b.txt sub/c.txt sub/deep/d.txt", ListTree(Source))
+        Assert.Equal(".hidden/e.txt b.txt sub/c.txt sub/deep/d.txt", ListTree(Source))
     End Sub
 
     <Fact>
@@ -189,6 +198,17 @@ Public Class BackupCoreTests
         Dim Mirror As String = Directory.CreateDirectory(Path.Combine(Scratch, "mirror")).FullName
         Dim Sync As New FileWatcher
         Sync.ActivateSyncPath(Watched, Mirror, ActiveFolder.ActiveFolderType.Source)
+        ' A watched folder whose name begins with another's is a folder of its own.
+        Dim Sibling As String = Directory.CreateDirectory(Watched & "2").FullName
+        Sync.ActivateSyncPath(Sibling, Directory.CreateDirectory(Path.Combine(Scratch, "mirror2")).FullName, ActiveFolder.ActiveFolderType.Source)
+        Assert.Equal(2, Sync.SyncFolders.GetActiveFoldersNames().Count)
+        File.WriteAllText(Path.Combine(Sibling, "s.txt"), "sibling")
+        Assert.True(WaitFor(Function() File.Exists(Path.Combine(Scratch, "mirror2", "s.txt"))))
+        Assert.False(File.Exists(Path.Combine(Mirror, "s.txt")))
+        Pump(1500)
+        Directory.CreateDirectory(Path.Combine(Watched, ".hidden"))
+        Assert.True(WaitFor(Function() Directory.Exists(Path.Combine(Mirror, ".hidden"))))
+        Pump(1500)
 
         File.WriteAllText(Path.Combine(Watched, "a.txt"), "one")
         Assert.True(WaitFor(Function() File.Exists(Path.Combine(Mirror, "a.txt"))))
@@ -207,5 +227,19 @@ Public Class BackupCoreTests
         File.WriteAllText(Path.Combine(Watched, "c.txt"), "three")
         Pump(2000)
         Assert.False(File.Exists(Path.Combine(Mirror, "c.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub StatusQueriesLookInsideFoldersOfAnotherStatus()
+        Dim Scratch As String = FreshFolders()
+        Dim Source As String = MakeTree(Path.Combine(Scratch, "src"), "old.txt", "sub/new/n.txt")
+        Dim Root As New FolderItem
+        Root.ReadSourceStructure(Source, Scratch, New BackupProfileExposed)
+        Root.FolderObject.ObjectStatus = BackupCore.Enumerations.BackupObjectStatus.Updated
+        Root.FileList("/src/old.txt").FileObject.ObjectStatus = BackupCore.Enumerations.BackupObjectStatus.NoChange
+        Root.FolderList("/src/sub").FolderObject.ObjectStatus = BackupCore.Enumerations.BackupObjectStatus.Updated
+
+        Assert.Equal({"/src/sub/new", "/src/sub/new/n.txt"}, Root.GetAllObjects(BackupCore.Enumerations.BackupObjectStatus.Created).Cast(Of PathObject).Select(Function(o) o.ObjectRelativePath))
+        Assert.Equal({"/src/sub/new"}, Root.GetAllFolder(BackupCore.Enumerations.BackupObjectStatus.Created).Cast(Of PathObject).Select(Function(o) o.ObjectRelativePath))
     End Sub
 End Class

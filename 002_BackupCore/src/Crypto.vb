@@ -64,6 +64,7 @@ Module Crypto
     End Function
 
     Public Sub CryptFile(ByVal Filename As String, ByVal Password As String, ByVal Origin As String, ByVal Destination As String)
+        Dim s1 As System.IO.FileStream = Nothing, s2 As System.IO.FileStream = Nothing
         Try
             Dim myCipher As New RijndaelManaged
             Dim cryptoStream1 As CryptoStream
@@ -71,8 +72,8 @@ Module Crypto
             myCipher.Key = CreateKey(Password)
             myCipher.IV = CreateIV(Password)
             ICryptoTransform = myCipher.CreateEncryptor(myCipher.Key, myCipher.IV)
-            Dim s1 As New System.IO.FileStream(Origin & "\" & Filename, FileMode.Open, FileAccess.Read)
-            Dim s2 As New System.IO.FileStream(Destination & "\" & Filename & ".enc", FileMode.Create, FileAccess.Write)
+            s1 = New System.IO.FileStream(Origin & "\" & Filename, FileMode.Open, FileAccess.Read)
+            s2 = New System.IO.FileStream(Destination & "\" & Filename & ".enc", FileMode.Create, FileAccess.Write)
             cryptoStream1 = New CryptoStream(s2, ICryptoTransform, CryptoStreamMode.Write)
             Dim bytIn(CInt(s1.Length - 1)) As Byte
             s1.Read(bytIn, 0, bytIn.Length)
@@ -87,6 +88,8 @@ Module Crypto
             IO.File.SetAttributes(Destination & "\" & Filename & ".enc", IO.File.GetAttributes(Origin & "\" & Filename))
             IO.File.SetLastAccessTimeUtc(Destination & "\" & Filename & ".enc", IO.File.GetLastAccessTimeUtc(Origin & "\" & Filename))
         Catch ex As Exception
+            If s1 IsNot Nothing Then s1.Close()
+            If s2 IsNot Nothing Then s2.Close()
             MsgBox(ex.Message)
         End Try
         Console.ReadLine()
@@ -94,6 +97,7 @@ Module Crypto
     End Sub
 
     Public Sub DeCryptFile(ByVal Filename As String, ByVal Password As String, ByVal Origin As String, ByVal Destination As String)
+        Dim s1 As System.IO.FileStream = Nothing, s2 As System.IO.FileStream = Nothing
         Try
             Dim myCipher As New RijndaelManaged
             Dim cryptoStream2 As CryptoStream
@@ -102,8 +106,8 @@ Module Crypto
             myCipher.Key = CreateKey(Password)
             myCipher.IV = CreateIV(Password)
             ICryptoTransform = myCipher.CreateDecryptor(myCipher.Key, myCipher.IV)
-            Dim s1 As New System.IO.FileStream(Destination & "\" & Filename, FileMode.Open, FileAccess.Read)
-            Dim s2 As New System.IO.FileStream(Origin & "\" & OutPutFilename, FileMode.Create, FileAccess.Write)
+            s1 = New System.IO.FileStream(Destination & "\" & Filename, FileMode.Open, FileAccess.Read)
+            s2 = New System.IO.FileStream(Origin & "\" & OutPutFilename, FileMode.Create, FileAccess.Write)
             cryptoStream2 = New CryptoStream(s2, ICryptoTransform, CryptoStreamMode.Write)
             Dim bytIn(CInt(s1.Length - 1)) As Byte
             s1.Read(bytIn, 0, bytIn.Length)
@@ -118,6 +122,8 @@ Module Crypto
             IO.File.SetAttributes(Origin & "\" & OutPutFilename, IO.File.GetAttributes(Destination & "\" & Filename))
             IO.File.SetLastAccessTimeUtc(Origin & "\" & OutPutFilename, IO.File.GetLastAccessTimeUtc(Destination & "\" & Filename))
         Catch ex As Exception
+            If s1 IsNot Nothing Then s1.Close()
+            If s2 IsNot Nothing Then s2.Close()
             MsgBox(ex.Message)
         End Try
         Console.ReadLine()
@@ -157,6 +163,7 @@ Module Crypto
             Else
                 strOutputFile = strOutputFile.Replace(".enc", "")
             End If
+            fsOutput = Nothing
             fsInput = New System.IO.FileStream(strInputFile, System.IO.FileMode.Open, FileAccess.Read)
             fsOutput = New System.IO.FileStream(strOutputFile, FileMode.OpenOrCreate, FileAccess.Write)
             fsOutput.SetLength(0)
@@ -207,7 +214,11 @@ Module Crypto
             "are correct and if the file exists.", MsgBoxStyle.Exclamation, "Invalid Path or Filename")
         Catch ex As Exception
             If fsInput IsNot Nothing Then fsInput.Close()
-            If fsOutput IsNot Nothing Then fsOutput.Close()
+            ' An output written through is kept when only its times, rights or attributes could
+            ' not be copied. Otherwise the partial output is removed and the caller told.
+            If fsOutput IsNot Nothing AndAlso Not fsOutput.CanWrite Then Exit Sub
+            If fsOutput IsNot Nothing Then fsOutput.Close() : File.Delete(strOutputFile)
+            Throw
         End Try
     End Sub
 #End Region

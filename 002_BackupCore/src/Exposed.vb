@@ -73,7 +73,7 @@ Public Class Exposed
 
             'Create detination folder if not existent
             If (Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.DirectCopy _
-                   Or ProfilesManagement.Enumerations.BackUpType.ZIP) Then
+                   Or Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.ZIP) Then
                 ' Make Mirror = If the Destination folder does not exist create it else continue to next step of populating
                 If Not Directory.Exists(Profile._DestinationFolder) Then
                     Try
@@ -173,6 +173,7 @@ Public Class Exposed
             RaiseEvent BackupEventAlert("Zip backup completed sucessfully", LogType.InfoEvent)
             Return True
         Catch ex As Exception
+            RaiseEvent BackupEventAlert("ABS engine DoZipBackup failed to complete ZIP backup sucessfully" & vbCrLf & ex.Message, LogType.ErrorEvent)
             Return False
         End Try
     End Function
@@ -236,7 +237,7 @@ Public Class Exposed
                 ' folder: "/Docs/a.txt" goes back to "<source root>/Docs/a.txt".
                 If Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.FTP Then
                     PathIo.RestoreDir(item, RootBaseSource & item)
-                ElseIf FileData.Attributes = IO.FileAttributes.Directory Then
+                ElseIf (FileData.Attributes And IO.FileAttributes.Directory) = IO.FileAttributes.Directory Then
                     ' The target path swaps the destination root for the source root, and Replace
                     ' swaps every occurrence. For roots "E:\Backup" and "D:\Data",
                     ' "E:\Backup\Docs\a.txt" becomes "D:\Data\Docs\a.txt".
@@ -382,33 +383,36 @@ Public Class Exposed
         fileReader = FreeFile()
         FileOpen(fileReader, ApplicationStartupPath & "\Backups\" & ProfileName.Replace(".bak", ".scn"), OpenMode.Input, OpenAccess.Read, OpenShare.Default)
 
-        Dim ConStr As New StringBuilder
-        ConStr.Append(LineInput(fileReader))
-
-        'Read last backup file info and exclude the header information
-        ConStr.Replace(ConStr.ToString, "")
-        For i As Integer = 1 To 8
+        Try
+            Dim ConStr As New StringBuilder
             ConStr.Append(LineInput(fileReader))
-        Next
-        ConStr.Replace(ConStr.ToString, "")
 
-        'Read Backup Content List
-        While Not EOF(fileReader)
-            ConStr.Append(LineInput(fileReader))
-            Dim BackupItem As New PathObject(ConStr.ToString, RootBaseSource)
-            ' Folder paths are collected for FixParentFlagState below.
-            If BackupItem.ObjectType = ObjectType.Folder Then FoldersFromLastBackup.Add(BackupItem.ObjectRelativePath)
-            ' Items in the last scan but missing from the current source are marked Deleted.
-            If Not SourceDirectory.FindObject(BackupItem) Then
-                BackupItem.ObjectStatus = BackupObjectStatus.Deleted
-                ObjectsDeleted.Add(BackupItem)
-            End If
-
+            'Read last backup file info and exclude the header information
             ConStr.Replace(ConStr.ToString, "")
-            System.Windows.Forms.Application.DoEvents()
-        End While
+            For i As Integer = 1 To 8
+                ConStr.Append(LineInput(fileReader))
+            Next
+            ConStr.Replace(ConStr.ToString, "")
 
-        FileClose(fileReader)
+            'Read Backup Content List
+            While Not EOF(fileReader)
+                ConStr.Append(LineInput(fileReader))
+                Dim BackupItem As New PathObject(ConStr.ToString, RootBaseSource)
+                ' Folder paths are collected for FixParentFlagState below.
+                If BackupItem.ObjectType = ObjectType.Folder Then FoldersFromLastBackup.Add(BackupItem.ObjectRelativePath)
+                ' Items in the last scan but missing from the current source are marked Deleted.
+                If Not SourceDirectory.FindObject(BackupItem) Then
+                    BackupItem.ObjectStatus = BackupObjectStatus.Deleted
+                    ObjectsDeleted.Add(BackupItem)
+                End If
+
+                ConStr.Replace(ConStr.ToString, "")
+                System.Windows.Forms.Application.DoEvents()
+            End While
+        Finally
+            ' Also on a scan that cannot be read, so the next scan write can open the file.
+            FileClose(fileReader)
+        End Try
 
         ' Runs after the whole scan is read, because it needs every folder path from the last
         ' backup.

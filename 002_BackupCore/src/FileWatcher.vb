@@ -104,9 +104,9 @@ Public Class FileWatcher
             PathIO.MoveSyncPath(e.FullPath, SyncFolders.GetRemoteTarget(e.FullPath), True)
             LogIt(PathType(e.FullPath) & " Created : @" & "-" & SyncFolders.GetOppositeFolderType(e.FullPath).ToString & SyncFolders.GetRelativePath(e.FullPath), ProfilesManagement.Enumerations.LogType.Normal)
         Catch ex As Exception
+            LogIt("Live Sync failed: " & e.FullPath & " " & ex.Message, ProfilesManagement.Enumerations.LogType.ErrorEvent)
         End Try
         ' The flag is cleared after the Try block, so a failed copy cannot block later events.
-        ' Failures are swallowed without a log entry.
         FileWatcherBusy = False
         Sleep(1)
     End Sub
@@ -121,6 +121,7 @@ Public Class FileWatcher
             PathIO.DeleteSyncPath(SyncFolders.GetRemoteTarget(e.FullPath))
             LogIt(PathType(e.FullPath) & " Deleted : @" & "-" & SyncFolders.GetOppositeFolderType(e.FullPath).ToString & SyncFolders.GetRelativePath(e.FullPath), ProfilesManagement.Enumerations.LogType.Normal)
         Catch ex As Exception
+            LogIt("Live Sync failed: " & e.FullPath & " " & ex.Message, ProfilesManagement.Enumerations.LogType.ErrorEvent)
         End Try
         FileWatcherBusy = False
         Sleep(1)
@@ -134,6 +135,7 @@ Public Class FileWatcher
             PathIO.MoveSyncPath(e.FullPath, SyncFolders.GetRemoteTarget(e.FullPath), True)
             LogIt(PathType(e.FullPath) & " Updated : @" & "-" & SyncFolders.GetOppositeFolderType(e.FullPath).ToString & SyncFolders.GetRelativePath(e.FullPath), ProfilesManagement.Enumerations.LogType.Normal)
         Catch ex As Exception
+            LogIt("Live Sync failed: " & e.FullPath & " " & ex.Message, ProfilesManagement.Enumerations.LogType.ErrorEvent)
         End Try
         FileWatcherBusy = False
         Sleep(10)
@@ -149,6 +151,7 @@ Public Class FileWatcher
             PathIO.RenameSyncPath(SyncFolders.GetRemoteTarget(e.OldFullPath), SyncFolders.GetRemoteTarget(e.FullPath))
             LogIt(PathType(e.FullPath) & " Renamed : @" & "-" & SyncFolders.GetOppositeFolderType(e.FullPath).ToString & SyncFolders.GetRelativePath(e.FullPath), ProfilesManagement.Enumerations.LogType.Normal)
         Catch ex As Exception
+            LogIt("Live Sync failed: " & e.FullPath & " " & ex.Message, ProfilesManagement.Enumerations.LogType.ErrorEvent)
         End Try
         FileWatcherBusy = False
         Sleep(10)
@@ -206,20 +209,20 @@ Public Class FileWatcher
     End Function
 
     ''' <summary>
-    ''' An empty result means no listed attribute value matched. Both checks treat that as a reason
-    ''' to ignore the event.
+    ''' An empty result means no listed attribute flag is set. Both checks treat that as a reason
+    ''' to ignore the event. A path may carry several flags, such as a hidden folder.
     ''' </summary>
     Private Function PathType(ByVal PathStr As String) As String
         Dim dirPath As New DirectoryInfo(PathStr)
         Dim attr As FileAttributes = dirPath.Attributes
-        If attr = FileAttributes.Directory Then
+        If (attr And FileAttributes.Directory) = FileAttributes.Directory Then
             Return "Folder"
-        ElseIf attr = FileAttributes.Archive Or attr = FileAttributes.Compressed Or _
-               attr = FileAttributes.Encrypted Or attr = FileAttributes.Hidden Or _
-               attr = FileAttributes.Normal Or attr = FileAttributes.Temporary Or _
-               attr = FileAttributes.NotContentIndexed Or attr = FileAttributes.System Or _
-               attr = FileAttributes.SparseFile Or attr = FileAttributes.ReparsePoint Or _
-               attr = FileAttributes.ReadOnly Then
+        ElseIf (attr And (FileAttributes.Archive Or FileAttributes.Compressed Or _
+               FileAttributes.Encrypted Or FileAttributes.Hidden Or _
+               FileAttributes.Normal Or FileAttributes.Temporary Or _
+               FileAttributes.NotContentIndexed Or FileAttributes.System Or _
+               FileAttributes.SparseFile Or FileAttributes.ReparsePoint Or _
+               FileAttributes.ReadOnly)) <> 0 Then
             Return "File"
         Else
             Return ""

@@ -177,21 +177,19 @@ Public Class FolderItem
 
     Public Function GetAllObjects(Optional ByVal ObjectStatus As BackupObjectStatus = BackupObjectStatus.AllItems) As ArrayList
         Dim Alist As New ArrayList
-        ' A folder whose status does not match is not descended into. For example, asking for
-        ' Created under a folder that is Updated returns nothing from that subtree.
+        ' Every folder is descended into, whatever its own status. For example, asking for Created
+        ' under a folder that is Updated returns the created files and folders inside it.
         If FolderObject.ObjectStatus = ObjectStatus Or ObjectStatus = BackupObjectStatus.AllItems Then
             Alist.Add(FolderObject)
-            For Each Fitem As DictionaryEntry In FileList
-                If Fitem.Value.FileObject.ObjectStatus = ObjectStatus Or ObjectStatus = BackupObjectStatus.AllItems Then
-                    Alist.Add(Fitem.Value.FileObject)
-                End If
-            Next
-            For Each Fitem As DictionaryEntry In FolderList
-                If Fitem.Value.FolderObject.ObjectStatus = ObjectStatus Or ObjectStatus = BackupObjectStatus.AllItems Then
-                    Alist.AddRange(Fitem.Value.GetAllObjects(ObjectStatus))
-                End If
-            Next
         End If
+        For Each Fitem As DictionaryEntry In FileList
+            If Fitem.Value.FileObject.ObjectStatus = ObjectStatus Or ObjectStatus = BackupObjectStatus.AllItems Then
+                Alist.Add(Fitem.Value.FileObject)
+            End If
+        Next
+        For Each Fitem As DictionaryEntry In FolderList
+            Alist.AddRange(Fitem.Value.GetAllObjects(ObjectStatus))
+        Next
         Return Alist
     End Function
 
@@ -201,11 +199,8 @@ Public Class FolderItem
             Alist.Add(FolderObject)
         End If
         For Each Fitem As DictionaryEntry In FolderList
-            ' Descends only into subfolders whose status equals this folder's status, not the
-            ' requested one.
-            If Fitem.Value.FolderObject.ObjectStatus = FolderObject.ObjectStatus Then
-                Alist.AddRange(Fitem.Value.GetAllFolder(ObjectStatus))
-            End If
+            ' Each subfolder adds itself only when its status is the requested one.
+            Alist.AddRange(Fitem.Value.GetAllFolder(ObjectStatus))
         Next
         Return Alist
     End Function

@@ -13,7 +13,7 @@ Public Class Folders
         Try
             Dim fileName As String = System.IO.Path.GetFileName(Src)
             Dim fullPath As String = Src
-            Dim CleanFullPath As String = fullPath.Replace("\" & fileName, "")
+            Dim CleanFullPath As String = If(fullPath.EndsWith("\" & fileName), fullPath.Substring(0, fullPath.Length - fileName.Length - 1), fullPath)
             Dim ParentFolder As String = GetParentFolderSource(CleanFullPath)
             Return Src.Replace(ParentFolder, ActiveFolders.Item(ParentFolder).Dst)
         Catch ex As Exception
@@ -51,9 +51,10 @@ Public Class Folders
     Private Function GetParentFolderSource(ByVal TargetPath As String) As String
         Dim ResPath As String = ""
         For Each MonitoredPath As String In ActiveFolders.Keys
-            ' The test holds when TargetPath starts with MonitoredPath. The first match wins, and
-            ' Hashtable order is unspecified.
-            If MonitoredPath & TargetPath.Replace(MonitoredPath, "") = TargetPath Then
+            ' The test holds when TargetPath is MonitoredPath or lies inside it, so a sibling such
+            ' as "C:\Src2" is not inside "C:\Src". The first match wins, and Hashtable order is
+            ' unspecified.
+            If MonitoredPath & TargetPath.Replace(MonitoredPath, "") = TargetPath AndAlso "\/".Contains((TargetPath & "\").Chars(MonitoredPath.Length)) Then
                 ResPath = MonitoredPath
                 Exit For
             End If

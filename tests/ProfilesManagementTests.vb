@@ -74,6 +74,7 @@ Public Class ProfilesManagementTests
         Assert.Equal(Enumerations.ProfileHealth.SourceMissing, Profile.GetProfileProblem)
         Profile._DestinationFolder = Path.Combine(Scratch, "gone")
         Assert.Equal(Enumerations.ProfileHealth.DestinationMissing, Profile.GetProfileProblem)
+        Assert.False(New BackupProfileExposed("gone.bak")._ProfileOK)
     End Sub
 
     <Fact>
@@ -147,6 +148,11 @@ Public Class ProfilesManagementTests
         Assert.StartsWith("early.bak:  Daily @", Listed(0))
         Assert.StartsWith("late.bak:  Daily @", Listed(1))
         Assert.Single(Items.GetNextScheduledProfiles(1).Split({ControlChars.NewLine}, StringSplitOptions.RemoveEmptyEntries))
+
+        ' Two held profiles that have come to be due in the same minute are not the next one's clash.
+        Items("late.bak")._Schedule.Time = Items("early.bak")._Schedule.Time
+        Items.Add("other.bak", NewProfile("other.bak", NewSchedule(Enumerations.BackUpFrequency.Daily, Now.AddHours(2).ToString("h:mm tt", Clock))))
+        Assert.True(Items("other.bak")._ProfileOK)
     End Sub
 
     <Fact>
@@ -157,12 +163,45 @@ Public Class ProfilesManagementTests
         BySerial._DestinationFolder = "F:\Backup"
         Dim ByLetter As BackupProfileExposed = NewProfile("letter.bak", NewSchedule(Enumerations.BackUpFrequency.Daily, "2:00 AM"))
         ByLetter._DestinationFolder = "E:\Backup"
+        Dim OtherDrive As BackupProfileExposed = NewProfile("other.bak", NewSchedule(Enumerations.BackUpFrequency.Daily, "3:00 AM"))
+        OtherDrive._DestinationFolder = "G:\Backup"
         Items.Add("serial.bak", BySerial)
         Items.Add("letter.bak", ByLetter)
+        Items.Add("other.bak", OtherDrive)
 
         Items.NewDetectedDrive.DriveLetter = "E:"
         Assert.Equal({"letter.bak"}, Items.GetAllExternalStorageProfiles().Cast(Of BackupProfileExposed).Select(Function(p) p._ProfileName))
         Items.NewDetectedDrive.DiskUniqueNumberIdentifier = "ABC123"
         Assert.Equal(2, Items.GetAllExternalStorageProfiles().Count)
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyAndYearlyRunsThatHavePassedMoveToTheSameOccurrenceNextTime()
+        Dim Last As New Date(Now.Year, Now.Month, Date.DaysInMonth(Now.Year, Now.Month), 23, 0, 0)
+        For Each Day As DayOfWeek In [Enum].GetValues(GetType(DayOfWeek))
+            Dim Schedule As BackupProfileSchedule = NewSchedule(Enumerations.BackUpFrequency.Monthly, "11:00 PM", CType(Day, Enumerations.Days), "2", CType(Now.Month, Enumerations.Months))
+            Dim NextMonth As Date = New Date(Last.Year, Last.Month, 1, 23, 0, 0).AddMonths(1)
+            Assert.Equal(NextMonth.AddDays((Day - NextMonth.DayOfWeek + 7) Mod 7 + 7), CDate(Invoke(Schedule, "GetDateToNextWeekDay", CType(Day, Enumerations.Days), Last, CByte(2), Enumerations.BackUpFrequency.Monthly)))
+            Schedule.Frequency = Enumerations.BackUpFrequency.Yearly
+            Dim NextYear As Date = New Date(Last.Year + 1, Last.Month, 1, 23, 0, 0)
+            Assert.Equal(NextYear.AddDays((Day - NextYear.DayOfWeek + 7) Mod 7 + 7), CDate(Invoke(Schedule, "GetDateToNextWeekDay", CType(Day, Enumerations.Days), Last, CByte(2), Enumerations.BackUpFrequency.Yearly)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub NowIsReadBackWhateverTheCulture()
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim ProgramNow As Reflection.MethodInfo = GetType(ABS.MainScreen).Assembly.GetType("ABS.Subs").GetMethod("GetNowTime")
+        Dim LibraryNow As Reflection.MethodInfo = GetType(BackupProfileExposed).Assembly.GetType("ProfilesManagement.Subs").GetMethod("GetNowTime")
+        ' The program's module sets up its settings, and their culture, on its first use.
+        ProgramNow.Invoke(Nothing, Nothing)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal(Now, CDate(ProgramNow.Invoke(Nothing, Nothing)), TimeSpan.FromSeconds(2))
+            Assert.Equal(Now, CDate(LibraryNow.Invoke(Nothing, {""})), TimeSpan.FromSeconds(2))
+            Assert.Equal(Today, CDate(LibraryNow.Invoke(Nothing, {"yyyyMMdd"})))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
     End Sub
 End Class

@@ -13,7 +13,7 @@ Module Subs
     ''' GeneralConfiguration.
     ''' </summary>
     Public Function GetNowTime() As Date
-        Return CDate(Now.ToString("", New System.Globalization.CultureInfo("en-US")))
+        Return Date.Parse(Now.ToString("", New System.Globalization.CultureInfo("en-US")), New System.Globalization.CultureInfo("en-US"))
     End Function
 
     Private Sub ShowMovingSign_Clicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles _MovingSign.TextClick

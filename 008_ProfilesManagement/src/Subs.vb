@@ -34,10 +34,10 @@ Module Subs
     ' The result is a Date, so the format only shapes an intermediate string. Parts that the
     ' format omits are lost; for example, "hh:mm" drops the seconds.
     If format = "" Then
-      ' The en-US text is converted back to Date using the current culture's parsing rules.
-      Return Now.ToString("", New CultureInfo("en-US"))
+      ' The en-US text is read back with the same en-US rules.
+      Return Date.Parse(Now.ToString("", New CultureInfo("en-US")), New CultureInfo("en-US"))
     Else
-      Return Now.ToString(format)
+      Return Date.ParseExact(Now.ToString(format), format, CultureInfo.CurrentCulture)
     End If
   End Function
 #End Region

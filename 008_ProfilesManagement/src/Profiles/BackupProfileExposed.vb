@@ -20,7 +20,8 @@ Public Class BackupProfileExposed
         Result = ReadProfileFile(ProfileName)
         ' The profile counts as OK only if the file was read and its health is exactly Good. A
         ' date-time conflict therefore also clears _ProfileOK, even if ReadProfileFile had set it.
-        If Me.GetProfileProblem = Enumerations.ProfileHealth.Good And Result Then
+        ' A file that was not read may have left no schedule, so its health is not asked.
+        If Result AndAlso Me.GetProfileProblem = Enumerations.ProfileHealth.Good Then
             Me._ProfileOK = True
         Else
             Me._ProfileOK = False
@@ -390,12 +391,12 @@ Public Class BackupProfileExposed
 
 
     Private Function GetLineFromScan(ByVal Section As ScanSections) As String
-
+        Dim FN As Integer = 0
         Try
             Dim ProfileNameNoExt As String = Path.GetFileNameWithoutExtension(_ProfileName)
             ' For example, "Backup1.bak" gives "Backup1.scn".
             ProfileNameNoExt = ProfileNameNoExt & ".scn"
-            Dim FN As Integer = FreeFile()
+            FN = FreeFile()
             FileOpen(FN, _ApplicationStartupPath & "\Backups\" & ProfileNameNoExt, OpenMode.Input, OpenAccess.Read)
             Dim linestr As String = ""
             ' The loop reads up to the section's own number, so the enum values are line numbers.
@@ -415,6 +416,7 @@ Public Class BackupProfileExposed
 
             Return ResultString
         Catch ex As Exception
+            If FN > 0 Then FileClose(FN)
             Return ""
         End Try
 

@@ -174,8 +174,9 @@ Public Class BackupProfileItems
         Try
 
             For Each oEntry As BackupProfileExposed In GetAllEnabledProfiles
-
-                ArrayToOrganize.Add(oEntry._Schedule.GetProfileCountDown, oEntry)
+                ' Profiles held already may have come to share a countdown since they were added;
+                ' the first is kept, as the clash is not the checked profile's.
+                If Not ArrayToOrganize.ContainsKey(oEntry._Schedule.GetProfileCountDown) Then ArrayToOrganize.Add(oEntry._Schedule.GetProfileCountDown, oEntry)
 
             Next
 
@@ -203,8 +204,8 @@ Public Class BackupProfileItems
         Dim ProfileList As New ArrayList
 
         For Each Profile As BackupProfileExposed In Profiles.Values
-            'filter by Disk Drive Signature
-            If NewDetectedDrive.DiskUniqueNumberIdentifier = Profile._NonUIsupported.DriveSerialNumber Then
+            'filter by Disk Drive Signature; a drive without one is matched by its letter
+            If NewDetectedDrive.DiskUniqueNumberIdentifier <> "" And NewDetectedDrive.DiskUniqueNumberIdentifier = Profile._NonUIsupported.DriveSerialNumber Then
                 ProfileList.Add(Profile)
             ElseIf Profile._NonUIsupported.DriveSerialNumber = "" And _
                 Profile._DestinationFolder.Split("\"c)(0) = NewDetectedDrive.DriveLetter Then

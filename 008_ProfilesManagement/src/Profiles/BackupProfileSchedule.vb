@@ -181,12 +181,15 @@ Public Class BackupProfileSchedule
             Select Case BackUpFrequency
 
                 Case Enumerations.BackUpFrequency.Monthly
-                    ' 35 days (5 weeks) keeps the weekday.
-                    AdjustedDate = DateAdd(DateInterval.Day, 7 * 5, AdjustedDate)
+                    ' 4 weeks keep the weekday; one more week where that is still an earlier
+                    ' occurrence in next month, or this month's fifth.
+                    AdjustedDate = DateAdd(DateInterval.Day, 7 * 4, AdjustedDate)
+                    If (AdjustedDate.Day - 1) \ 7 + 1 <> Increment Then AdjustedDate = DateAdd(DateInterval.Day, 7, AdjustedDate)
 
                 Case Enumerations.BackUpFrequency.Yearly
-                    ' 371 days (53 weeks) keeps the weekday.
-                    AdjustedDate = DateAdd(DateInterval.Day, 7 * 53, AdjustedDate)
+                    ' 52 weeks keep the weekday; one more week where that is an earlier occurrence.
+                    AdjustedDate = DateAdd(DateInterval.Day, 7 * 52, AdjustedDate)
+                    If (AdjustedDate.Day - 1) \ 7 + 1 <> Increment Then AdjustedDate = DateAdd(DateInterval.Day, 7, AdjustedDate)
             End Select
 
         End If

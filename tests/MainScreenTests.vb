@@ -29,7 +29,8 @@ Public Class MainScreenTests
 
         RunProgram(Sub(Program, Boxes)
                        Dim Settings As String = File.ReadAllText(Path.Combine(AppFolder, "GeneralConfiguration.dll"))
-                       Assert.Equal({"[www]", "[General]", "[Update]", "[Backup]"}, Settings.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("[")))
+                       ' The update log starts first and writes its section into the new file.
+                       Assert.Equal({"[Update]", "[www]", "[General]", "[Backup]"}, Settings.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("[")))
                        Assert.Equal("listed.bak", Tree(Program).Nodes(0).Nodes("Active").Nodes(0).Text)
                        Assert.StartsWith("Daily @3:00 AM", Find(Of TextBox)(Program, "ScheduleLog").Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(2))
                        Assert.True(Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled)
@@ -109,6 +110,17 @@ Public Class MainScreenTests
         WriteProfile("many", Enumerations.BackUpType.DirectCopy, Many, MakeTree(Path.Combine(Scratch, "dst2")), Sub(p) p._Schedule.Time = "4:00 AM")
 
         RunProgram(Sub(Program, Boxes)
+                       ' Cancel while the profiles reload, before any backup ran, has nothing to stop.
+                       Dim ReloadCanceller As New Timer With {.Interval = 1}
+                       AddHandler ReloadCanceller.Tick, Sub()
+                                                            If Find(Of Button)(Program, "ProfileRun").Text <> "Cancel" Then Return
+                                                            ReloadCanceller.Stop()
+                                                            Find(Of Button)(Program, "ProfileRun").PerformClick()
+                                                        End Sub
+                       ReloadCanceller.Start()
+                       TreeMenu(Program, "", "ReloadProfilesToolStripMenuItem")
+                       Assert.Contains("Backup operation for  was cancelled at 0%", Boxes.Texts)
+
                        Dim Progress As New List(Of Integer)
                        Dim Bar As Controls.ProgressbarWithPercentage = Find(Of Controls.ProgressbarWithPercentage)(Program, "ProgressBar")
                        AddHandler Bar.Invalidated, Sub() If Bar.Visible Then Progress.Add(Bar.Value)
@@ -323,9 +335,9 @@ Public Class MainScreenTests
     ''' <summary>
     ''' The device-change message that Windows sends for a drive letter (537 with a volume mask).
     ''' </summary>
-    Private Shared Sub SendDeviceChange(ByVal Program As ABS.MainScreen, ByVal Change As Integer, ByVal DriveLetter As Char)
+    Private Shared Sub SendDeviceChange(ByVal Program As ABS.MainScreen, ByVal Change As Integer, ByVal DriveLetter As Char, Optional ByVal DeviceType As Integer = 2)
         Dim Volume As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(20)
-        Runtime.InteropServices.Marshal.Copy({20, 2, 0, 1 << (Asc(DriveLetter) - Asc("A"c)), 0}, 0, Volume, 5)
+        Runtime.InteropServices.Marshal.Copy({20, DeviceType, 0, 1 << (Asc(DriveLetter) - Asc("A"c)), 0}, 0, Volume, 5)
         Invoke(Program, "WndProc", Message.Create(Program.Handle, 537, New IntPtr(Change), Volume))
     End Sub
 
@@ -341,6 +353,9 @@ Public Class MainScreenTests
             MakeTree(Path.Combine(Scratch, "E:", "Backup", "data"))
             WriteProfile("usb", Enumerations.BackUpType.DirectCopy, MakeTree(Path.Combine(Scratch, "data"), "a.txt", "sub/b.txt"), "E:\Backup")
             RunProgram(Sub(Program, Boxes)
+                           ' A serial port (device type 3) that arrives names no drive.
+                           SendDeviceChange(Program, &H8000, "E"c, 3)
+                           Assert.DoesNotContain(LogLines(Program), Function(l) l.StartsWith("USB Drive arrived"))
                            Boxes.Enqueue("Always")
                            SendDeviceChange(Program, &H8000, "E"c)
                            Assert.True(WaitFor(Function() File.Exists(Path.Combine(BackupsFolder, "usb.log"))))
@@ -408,13 +423,14 @@ Public Class MainScreenTests
                        ClickMenu(Program, "Mnu_Restore")
                        Assert.True(Program.Visible)
 
-                       Dim Run As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+                       ' Read afresh after each click, as the program closes its key.
+                       Dim Run As Func(Of Microsoft.Win32.RegistryKey) = Function() Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
                        Dim StartWithSystem As MenuItem = Member(Of MenuItem)(Program, "MenuItem3")
                        If StartWithSystem.Checked Then StartWithSystem.PerformClick()
                        StartWithSystem.PerformClick()
-                       Assert.Equal(Application.ExecutablePath, Run.GetValue("AutomaticBackup"))
+                       Assert.Equal(Application.ExecutablePath, Run().GetValue("AutomaticBackup"))
                        StartWithSystem.PerformClick()
-                       Assert.Null(Run.GetValue("AutomaticBackup"))
+                       Assert.Null(Run().GetValue("AutomaticBackup"))
 
                        Dim Clock As Timer = Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime")
                        ClickMenu(Program, "Mnu_PauseRestart")

@@ -38,6 +38,10 @@ Public Class OutsideHelpersTests
             File.WriteAllText(Path.Combine(Site, "update.ini"), "1.0.0" & vbCrLf)
             WriteSettings(Server, Now.AddDays(-100))
             RunProgram(Sub(Program, Boxes) Assert.Contains("There is no new version of ABS at this time", LogLines(Program)))
+            ' An older version with a two-digit minor number.
+            File.WriteAllText(Path.Combine(Site, "update.ini"), "0.11.0" & vbCrLf)
+            WriteSettings(Server, Now.AddDays(-100))
+            RunProgram(Sub(Program, Boxes) Assert.Contains("There is no new version of ABS at this time", LogLines(Program)))
 
             Server.Dispose()
             WriteSettings(Server, Now.AddDays(-100))

@@ -24,11 +24,11 @@ Public Class LiveUpdateLog
             ' after saving.
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
 
-            source = New IniConfigSource(PathToFile)
             If Not File.Exists(PathToFile) Then
                 Dim create As New FileStream(PathToFile, FileMode.Create, FileAccess.Write, FileShare.Write)
                 create.Close()
             End If
+            source = New IniConfigSource(PathToFile)
 
             If source.Configs("Update") Is Nothing Then
                 source.AddConfig("Update")
@@ -41,7 +41,7 @@ Public Class LiveUpdateLog
                 source.Configs("Update").Set("LastUpdateChecked", GetNowTime.ToString)
             End If
             ' A value in the file overrides the default of 45.
-            CheckInterval = Int(source.Configs("Update").Get("UpdateInterval"))
+            CheckInterval = Int(If(source.Configs("Update").Get("UpdateInterval"), CheckInterval))
 
             source.Save(PathToFile)
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(_SystemOSculture)
@@ -142,18 +142,22 @@ Public Class LiveUpdateLog
         Dim ProgressChange As Double = -1
         Dim ProgressPercentage As Integer = Nothing
         RaiseEvent BackupEventAlert("Requesting update information ", ProfilesManagement.Enumerations.LogType.Debug)
-        Do
-            Dim ReadedBytes(4095) As Byte
-            Dim get_ReadedBytes = WebResponce.GetResponseStream.Read(ReadedBytes, Nothing, 4096)
+        Try
+            Do
+                Dim ReadedBytes(4095) As Byte
+                Dim get_ReadedBytes = WebResponce.GetResponseStream.Read(ReadedBytes, Nothing, 4096)
 
 
-            ProgressPercentage += get_ReadedBytes
-            ' Read returns 0 only at the end of the response.
-            If get_ReadedBytes = Nothing Then Exit Do
-            WriteStream.Write(ReadedBytes, 0, get_ReadedBytes)
-        Loop
-        WebResponce.GetResponseStream.Close()
-        WriteStream.Close()
+                ProgressPercentage += get_ReadedBytes
+                ' Read returns 0 only at the end of the response.
+                If get_ReadedBytes = Nothing Then Exit Do
+                WriteStream.Write(ReadedBytes, 0, get_ReadedBytes)
+            Loop
+        Finally
+            ' Also when the connection breaks, so the file is not left open.
+            WebResponce.GetResponseStream.Close()
+            WriteStream.Close()
+        End Try
         RaiseEvent BackupEventAlert("Information received, computing version diferences", ProfilesManagement.Enumerations.LogType.Debug)
 
     End Sub
@@ -187,10 +191,10 @@ Public Class LiveUpdateLog
     Private Function NewVersionAvailable(ByVal WebUpdateVersion As String) As Boolean
         NewVersionAvailable = False
         Dim oldVirsion As String = ComponentVersion()
-        ' The version is packed as major, minor and a two-digit build. For example, 2.3.7 becomes
-        ' 2307.
-        Dim currentVersion As Integer = Int(oldVirsion.Split(".")(0) & oldVirsion.Split(".")(1) & Right("00" & oldVirsion.Split(".")(2), 2))
-        Dim webVersion As String = Int(WebUpdateVersion.Split(".")(0) & WebUpdateVersion.Split(".")(1) & Right("00" & WebUpdateVersion.Split(".")(2), 2))
+        ' The version is packed as major, a two-digit minor and a two-digit build. For example,
+        ' 2.3.7 becomes 20307.
+        Dim currentVersion As Integer = Int(oldVirsion.Split(".")(0) & Right("00" & oldVirsion.Split(".")(1), 2) & Right("00" & oldVirsion.Split(".")(2), 2))
+        Dim webVersion As String = Int(WebUpdateVersion.Split(".")(0) & Right("00" & WebUpdateVersion.Split(".")(1), 2) & Right("00" & WebUpdateVersion.Split(".")(2), 2))
         If currentVersion = webVersion Then
             NewVersionAvailable = False
         Else

@@ -31,6 +31,10 @@ Public Class MainScreen
     Private Const WM_DEVICECHANGE As Integer = 537
     Private Const DBT_DEVICEARRIVAL As Integer = &H8000
     Private Const DBT_DEVICEREMOVECOMPLETE As Integer = &H8004
+    ''' <summary>
+    ''' The device type of a broadcast that names drive letters; other devices carry no unit mask.
+    ''' </summary>
+    Private Const DBT_DEVTYP_VOLUME As Integer = 2
 
     ''' <summary>
     ''' Guard for the USB path: set on arrival, cleared when the lookup starts and after each run.
@@ -104,6 +108,7 @@ Public Class MainScreen
                     ' before MyBase.WndProc and is not processed.
                     If SafetyWndProcWorkAllowed Then Exit Sub
                     Dim Volume As DEV_BROADCAST_VOLUME = Marshal.PtrToStructure(m.LParam, GetType(DEV_BROADCAST_VOLUME))
+                    If Volume.dbcv_devicetype <> DBT_DEVTYP_VOLUME Then Exit Select
                     DriveLetterDetected = GetDriveLetterFromMask(Volume.dbcv_unitmask) & ":"
                     Subs.ShowMovingSign2("      Looks like a USB device (" & DriveLetterDetected & ") arrived!" & vbCrLf & "ABS will refresh the profiles", "External Storage...", 5500)
                     LogIt("USB Drive arrived (" & DriveLetterDetected & ")... ABS will refresh the profiles", LogType.Information)
@@ -582,6 +587,7 @@ Public Class MainScreen
         Else
             MenuItem3.Checked = True
         End If
+        key.Close()
         _WatchDogTime.StartTimer()
         ScreenMode = MainScreenMode.Resting
         BoxProfiles.TipToolGroupIcon = "Badges:" & vbCrLf & "         Pink: OK/Disabled" & vbCrLf _
@@ -890,7 +896,7 @@ Public Class MainScreen
     ''' InvokeRequired test. All other messages are marshalled to the UI thread before they reach
     ''' LogIt.
     ''' </summary>
-    Private Sub UpdateProgressBarLogMessage(ByVal Message As String, ByVal EventType As LogType) Handles _MainScreenConf.BackupEventAlert, _MainScreenConf.BackupEventAlert, _WatchDogTime.BackupEventAlert, Sync.BackupEventAlert, Backup.BackupEventAlert, Restore.BackupEventAlert
+    Private Sub UpdateProgressBarLogMessage(ByVal Message As String, ByVal EventType As LogType) Handles _MainScreenConf.BackupEventAlert, _WatchDogTime.BackupEventAlert, Sync.BackupEventAlert, Backup.BackupEventAlert, Restore.BackupEventAlert
 
         If EventType = LogType.WorkingBarValue Then
             ProgressBar.Value = CInt(Int(Message))
@@ -937,8 +943,7 @@ Public Class MainScreen
         If Not ProfileSelected = "" Then
             If _BackupProfiles.GetProfile(ProfileSelected)._ProfileEnabled Then
                 ProfileRun.Enabled = True
-                Dim toolTip1 As New System.Windows.Forms.ToolTip()
-                toolTip1.SetToolTip(ProfileRun, "Run Profile: " & ProfileSelected)
+                ToolTip.SetToolTip(ProfileRun, "Run Profile: " & ProfileSelected)
             Else
                 ProfileRun.Enabled = False
             End If
@@ -987,7 +992,7 @@ Public Class MainScreen
         Else
             ' Only raises the stop flag; the operation ends when the backup code checks it. The
             ' click is processed at all only because the run pumps messages.
-            CType(CancelHoldingObject, Exposed).StopBackupProcess = True
+            If CancelHoldingObject IsNot Nothing Then CType(CancelHoldingObject, Exposed).StopBackupProcess = True
             LogIt("Backup operation for " & ActiveRunningProfile & " was cancelled at " & ProgressBar.Value & "%", LogType.Information)
             MsgBox("Backup operation for " & ActiveRunningProfile & " was cancelled at " & ProgressBar.Value & "%", MsgBoxStyle.Exclamation, "Backup operation cancelled")
         End If
@@ -1038,7 +1043,7 @@ Public Class MainScreen
         AddHandler Backup.AnalyzingFileStructure, AddressOf Analyzing
         Application.DoEvents()
         ActiveRunningProfile = ProfileToRun
-        ' Kept so the Cancel button can reach the running backup.
+        ' Kept so the Cancel button can reach the running backup, as the restores below do.
         CancelHoldingObject = Backup
         ' The profile's own detail level applies during the run, and the previous level is
         ' restored at the end. A value outside the scrollbar's 1–6 range throws when assigned.
@@ -1084,7 +1089,7 @@ Public Class MainScreen
                     Application.StartupPath & "\Backups\" & NewProfileName)
             _BackupProfiles.Rename(OldProfileName, NewProfileName)
             LogIt("ABS Profile got renamed from: " & OldProfileName & " to:" & _
-                  NewProfileName & " Sucessfully", LogType.Errors)
+                  NewProfileName & " Sucessfully", LogType.Information)
 
         Catch ex As Exception
             MsgBox("Error renaming profile! the old name will be used. Check spell" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
@@ -1208,6 +1213,7 @@ Public Class MainScreen
             ScreenMode = MainScreenMode.Working
             LogIt("Unzip backup Initiated..." & ProfileName, LogType.Information)
             Backup = New Exposed(_BackupProfiles.GetProfile(ProfileName))
+            CancelHoldingObject = Backup
             Backup.RestoreZipBackup()
             Application.DoEvents()
         Else
@@ -1246,7 +1252,6 @@ Public Class MainScreen
             Restore.Left = Me.Location.X + 200
             Restore.Top = Me.Location.Y + 50
             Restore.UI.Show()
-            AddHandler Restore.CancelButtonPressed, AddressOf HandleCancelButtonPressed
             Me.Cursor = Cursors.Default
             LogIt("Restore files loaded sucessfully, Profile: " & ProfileName, LogType.Information)
         Catch ex As Exception
@@ -1265,6 +1270,7 @@ Public Class MainScreen
         Restore.Dispose()
         Restore = Nothing
         Backup = New Exposed(_BackupProfiles.GetProfile(ProfileToRestore))
+        CancelHoldingObject = Backup
         Backup.RestoreIncrementalBackup(RealSourceFolder)
         ScreenMode = MainScreenMode.PrepareToRest
         ScreenMode = MainScreenMode.Resting
@@ -1295,6 +1301,7 @@ Public Class MainScreen
             key.DeleteValue("AutomaticBackup", False)
             LogIt("Automatic Backup has been set to start on user demand ONLY", LogType.Information)
         End If
+        key.Close()
     End Sub
 #End Region
 
@@ -1323,9 +1330,9 @@ Public Class MainScreen
     Private Sub Mnu_Update_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Update.Click, UpdateButton.Click
         Try
             LogIt("Live Update process Started", LogType.Information)
-            ' The update program gets the update source and the install folder as one
-            ' space-separated argument string.
-            System.Diagnostics.Process.Start("LiveUpdate.exe", _MainScreenConf.InternetUpdate & " " & Application.StartupPath)
+            ' The update program gets the update source and the install folder, quoted as it may
+            ' hold spaces.
+            System.Diagnostics.Process.Start("LiveUpdate.exe", _MainScreenConf.InternetUpdate & " """ & Application.StartupPath & """")
         Catch ex As Exception
             LogIt("ABS failed to lauch LiveUpdate.exe." & ex.Message, LogType.Errors)
             MsgBox("ABS failed to lauch LiveUpdate.exe." & ex.Message, MsgBoxStyle.Critical, "Error Launching update")

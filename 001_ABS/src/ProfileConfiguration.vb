@@ -6,9 +6,8 @@ Public Class ProfileConfiguration
     Public Event SavedConfiguration(ByVal ProfileName As String)
 
     Private Sub Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Save.Click
-        Dim SaveProfile As Profiles.BackupProfileExposed = New Profiles.BackupProfileExposed
+        Dim SaveProfile As Profiles.BackupProfileExposed = ConfigurationUI1.ShowGetFullProfile
         AddHandler SaveProfile.BackupEventAlert, AddressOf ProfileEventHandler
-        SaveProfile = ConfigurationUI1.ShowGetFullProfile
 
         ' A failed save leaves the window open with its edits, so the user can retry.
         If Not SaveProfile.SaveProfile Then

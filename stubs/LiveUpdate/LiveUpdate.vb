@@ -7,7 +7,7 @@ Imports System.IO.Compression
 
 Module LiveUpdate
     Function Main(ByVal Args() As String) As Integer
-        Dim ProgramFolder As String = If(Args.Length > 1, String.Join(" ", Args.Skip(1)), AppDomain.CurrentDomain.BaseDirectory)
+        Dim ProgramFolder As String = If(Args.Length > 1, Args(1), AppDomain.CurrentDomain.BaseDirectory)
         Dim Address As String = If(Args.Length > 0, Args(0), ReadUpdateAddress(ProgramFolder))
         Dim Package As String = Path.GetTempFileName()
         Try

@@ -39,6 +39,16 @@ Public Class BackupResultsTests
             Row(Grid, "sub").Expand()
             Assert.Equal(5, Grid.Rows.Count)
         End Using
+
+        ' A folder given without a profile lists and expands the same way.
+        Using Boxes As New MessageBoxAnswers, Restore As New RestoreUI(Path.Combine(Destination, "src"), "To: " & Source)
+            Restore.UI.Show()
+            Dim Grid As TreeGridView = Find(Of TreeGridView)(Restore.UI, "TreeGrid")
+            Row(Grid, "sub").Expand()
+            Assert.Equal({"src|Root|False", "-sub||True", "--deep||True", "--b.txt|9 bytes|True", "-a.txt|5 bytes|True"}, Shown(Grid))
+            Assert.NotNull(Row(Grid, "b.txt").Image)
+            Assert.Empty(Boxes.Texts)
+        End Using
     End Sub
 
     <Fact>
@@ -53,6 +63,11 @@ Public Class BackupResultsTests
             Row(Grid, "src").Expand()
             Assert.Equal({"/|Root|False", "-src||True", "--sub||True", "--a.txt|9 bytes|True", "-top.txt|7 bytes|True"}, Shown(Grid))
             Assert.Equal("/src/a.txt", Row(Grid, "a.txt").Tag)
+        End Using
+
+        ' With the server gone the listing fails, and says so.
+        Using Boxes As New MessageBoxAnswers, Restore As New RestoreUI(Profile(Enumerations.BackUpType.FTP, MakeTree(Path.Combine(Scratch, "src")), Scratch, "127.0.0.1:1"), "To: source")
+            Assert.Contains(Boxes.Texts, Function(t) t.StartsWith("Error Loading file Structure. (BackupResults.LoadNodeTreeFTP)"))
         End Using
     End Sub
 

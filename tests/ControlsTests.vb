@@ -86,6 +86,13 @@ Public Class ControlsTests
             Box.BoxExpanded = True
             Assert.Equal(150, Box.Height)
             Assert.Equal("Collapsed,Expanded", String.Join(",", States))
+
+            ' Without MaximizedHeight the box comes back to its own height.
+            Box.MaximizedHeight = 0
+            Box.Height = 120
+            Box.BoxExpanded = False
+            Box.BoxExpanded = True
+            Assert.Equal(120, Box.Height)
         End Using
     End Sub
 End Class

@@ -154,9 +154,12 @@ Public Class BackupResults
                 End Try
             Next
         Catch ex As Exception
-            ' Any other failure ends the listing. Rows already added are kept, and no alert is
-            ' raised.
-            ex = ex
+            ' Any other failure ends the listing. Rows already added are kept, and the failure is
+            ' told, as for a disk tree.
+            RaiseEvent BackupEventAlert("Error Loading file Structure. " & _
+                "(BackupResults.LoadNodeTreeFTP)" & vbCrLf & ex.Message, Enumerations.LogType.Error)
+            MsgBox("Error Loading file Structure. " & _
+                "(BackupResults.LoadNodeTreeFTP)" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
         End Try
         Me.TreeGrid.Cursor = Cursors.Default
 
@@ -194,9 +197,9 @@ Public Class BackupResults
 
                     Node.Nodes.Add(status, DirInfo.Name, "", DirInfo.LastWriteTime)
                     Node.Nodes(Node.Nodes.Count - 1).Tag = DirInfo.FullName
-                    ' Icon lookup reads profile, so profile must be set before a disk tree is
-                    ' loaded. Otherwise the outer handler shows the error box.
-                    Node.Nodes(Node.Nodes.Count - 1).Image = extractico.GetHDicon(DirInfo.FullName, profile._SourceFolder, profile._DestinationFolder, True)
+                    ' With a profile the icon tells whether the item is still at the source; a
+                    ' folder loaded without one shows the item's own icon.
+                    Node.Nodes(Node.Nodes.Count - 1).Image = If(profile Is Nothing, extractico.GetIcon(DirInfo.FullName, ExtractIcon.IconSize.Small_16x16), extractico.GetHDicon(DirInfo.FullName, profile._SourceFolder, profile._DestinationFolder, True))
                     Node.Nodes(Node.Nodes.Count - 1).ContextMenuStrip = Menu
                     ' On disk the placeholder is added only for folders that have content. If this
                     ' check is refused, the folder row is kept but it has no expand arrow.
@@ -219,7 +222,7 @@ Public Class BackupResults
                     Node.Nodes.Add(status, infoFile.Name, Size.GetSizeFormatted(infoFile.FullName), infoFile.LastWriteTime)
                     Node.Nodes(Node.Nodes.Count - 1).Tag = infoFile.FullName
                     Node.Nodes(Node.Nodes.Count - 1).ContextMenuStrip = Menu
-                    Node.Nodes(Node.Nodes.Count - 1).Image = extractico.GetHDicon(infoFile.FullName, profile._SourceFolder, profile._DestinationFolder, False)
+                    Node.Nodes(Node.Nodes.Count - 1).Image = If(profile Is Nothing, extractico.GetIcon(infoFile.FullName, ExtractIcon.IconSize.Small_16x16), extractico.GetHDicon(infoFile.FullName, profile._SourceFolder, profile._DestinationFolder, False))
 
                 Catch ex As UnauthorizedAccessException
                     RaiseEvent BackupEventAlert("File " & infoFile.FullName & _
@@ -248,9 +251,10 @@ Public Class BackupResults
             Me.TreeGrid.SuspendLayout()
             e.Node.Nodes.Clear()
 
-            ' Children are loaded only for these two backup types. For any other type the node is
-            ' left empty but is still recorded as loaded.
-            Select Case profile._Schedule.TypeOfBackup
+            ' Children are loaded only for these two backup types, a folder loaded without a
+            ' profile as one on disk. For any other type the node is left empty but is still
+            ' recorded as loaded.
+            Select Case If(profile Is Nothing, Enumerations.BackUpType.DirectCopy, profile._Schedule.TypeOfBackup)
                 Case Enumerations.BackUpType.FTP
                     Console.WriteLine(e.Node.Tag & "/", e.Node)
                     LoadNodeTreeFTP(e.Node.Tag, e.Node)
@@ -268,9 +272,8 @@ Public Class BackupResults
     End Sub
 
     Private Sub MouseDown2(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeGrid.MouseDown
-        ' LastKeyPressed changes only on KeyDown. After Ctrl is released, left clicks still count
-        ' as multi-select until another key is pressed.
-        MultiSelectModeActive = (e.Button = MouseButtons.Left And LastKeyPressed = Keys.ControlKey)
+        ' A left click counts as multi-select only while Ctrl is held.
+        MultiSelectModeActive = (e.Button = MouseButtons.Left And (Control.ModifierKeys And Keys.Control) = Keys.Control)
     End Sub
 
     Private Sub TreeGrid_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles TreeGrid.CellMouseDown

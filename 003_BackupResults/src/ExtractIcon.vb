@@ -61,13 +61,15 @@ Public Class ExtractIcon
               Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
             tmpIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
 
-            Return tmpIcon.ToBitmap()
+            GetIcon = tmpIcon.ToBitmap()
+            tmpIcon.Dispose()
         Else
             retVal = SHGetFileInfo(Path, 0, shfi, _
               Marshal.SizeOf(shfi), SHGFI_ICON)
             tmpIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
 
-            Return tmpIcon.ToBitmap()
+            GetIcon = tmpIcon.ToBitmap()
+            tmpIcon.Dispose()
         End If
 
     End Function

@@ -287,7 +287,7 @@ Public Class BackupTreeView
     End Sub
 
     Private Sub ProfileClicked_Click(ByVal Sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles BackupTree.NodeMouseClick
-        If e.Node.Text.ToLower.LastIndexOf(".bak") = (e.Node.Text.Length - 4) Then
+        If e.Node.Text.ToLower.EndsWith(".bak") Then
             RaiseEvent ProfileClicked(e.Node.Text)
         Else
             ' An empty name tells listeners that no profile is selected.

@@ -299,8 +299,8 @@ Public Class CustomGroupBox
         Me.Anchor = _LastDockStatus
 
         ' An exact height of 27 is the collapsed strip, so MaximizedHeight is used instead. If
-        ' MaximizedHeight was never set, it is 0.
-        If Me.Height = 27 Then
+        ' MaximizedHeight was never set, it is 0, and the height from before collapsing is kept.
+        If Me.Height = 27 And _ExpandedHeight > 0 Then
             _LastHeight = _ExpandedHeight
         End If
 

@@ -110,14 +110,19 @@ Public Class MainScreenTests
         WriteProfile("many", Enumerations.BackUpType.DirectCopy, Many, MakeTree(Path.Combine(Scratch, "dst2")), Sub(p) p._Schedule.Time = "4:00 AM")
 
         RunProgram(Sub(Program, Boxes)
+                       ' Presses Cancel once Ready holds, while the program pumps messages.
+                       Dim CancelWhen As Action(Of Func(Of Boolean)) =
+                           Sub(Ready)
+                               Dim Canceller As New Timer With {.Interval = 1}
+                               AddHandler Canceller.Tick, Sub()
+                                                              If Not Ready() Then Return
+                                                              Canceller.Stop()
+                                                              Find(Of Button)(Program, "ProfileRun").PerformClick()
+                                                          End Sub
+                               Canceller.Start()
+                           End Sub
                        ' Cancel while the profiles reload, before any backup ran, has nothing to stop.
-                       Dim ReloadCanceller As New Timer With {.Interval = 1}
-                       AddHandler ReloadCanceller.Tick, Sub()
-                                                            If Find(Of Button)(Program, "ProfileRun").Text <> "Cancel" Then Return
-                                                            ReloadCanceller.Stop()
-                                                            Find(Of Button)(Program, "ProfileRun").PerformClick()
-                                                        End Sub
-                       ReloadCanceller.Start()
+                       CancelWhen(Function() Find(Of Button)(Program, "ProfileRun").Text = "Cancel")
                        TreeMenu(Program, "", "ReloadProfilesToolStripMenuItem")
                        Assert.Contains("Backup operation for  was cancelled at 0%", Boxes.Texts)
 
@@ -137,13 +142,7 @@ Public Class MainScreenTests
                        Assert.Equal("run.scn", Tree(Program).Nodes.Find("run.bak", True)(0).Nodes(0).Text)
                        Assert.Equal("Run", Find(Of Button)(Program, "ProfileRun").Text)
 
-                       Dim Canceller As New Timer With {.Interval = 1}
-                       AddHandler Canceller.Tick, Sub()
-                                                      If Not Directory.Exists(Path.Combine(Scratch, "dst2", "many")) Then Return
-                                                      Canceller.Stop()
-                                                      Find(Of Button)(Program, "ProfileRun").PerformClick()
-                                                  End Sub
-                       Canceller.Start()
+                       CancelWhen(Function() Directory.Exists(Path.Combine(Scratch, "dst2", "many")))
                        Program.LogIt("", LogType.Information)
                        Tree(Program).SelectedNode = Tree(Program).Nodes.Find("many.bak", True)(0)
                        Find(Of Button)(Program, "ProfileRun").PerformClick()

@@ -47,7 +47,6 @@ Public Class MainScreen
     Private ActiveRunningProfileLog As New ArrayList
     Private ActiveRunningProfile As String = ""
     Private WithEvents Backup As Exposed
-    Private CancelHoldingObject As Object
     Private OpenedScreenWindows As Byte = 0
     Private WithEvents Restore As BackupResults.RestoreUI
 
@@ -990,9 +989,10 @@ Public Class MainScreen
             UserExecutedRunProfile(BackupTreeView.SelectedProfile)
 
         Else
-            ' Only raises the stop flag; the operation ends when the backup code checks it. The
-            ' click is processed at all only because the run pumps messages.
-            If CancelHoldingObject IsNot Nothing Then CType(CancelHoldingObject, Exposed).StopBackupProcess = True
+            ' Only raises the stop flag of the engine of the last run or restore, if one ran; the
+            ' operation ends when the backup code checks it. The click is processed at all only
+            ' because the run pumps messages.
+            If Backup IsNot Nothing Then Backup.StopBackupProcess = True
             LogIt("Backup operation for " & ActiveRunningProfile & " was cancelled at " & ProgressBar.Value & "%", LogType.Information)
             MsgBox("Backup operation for " & ActiveRunningProfile & " was cancelled at " & ProgressBar.Value & "%", MsgBoxStyle.Exclamation, "Backup operation cancelled")
         End If
@@ -1043,8 +1043,6 @@ Public Class MainScreen
         AddHandler Backup.AnalyzingFileStructure, AddressOf Analyzing
         Application.DoEvents()
         ActiveRunningProfile = ProfileToRun
-        ' Kept so the Cancel button can reach the running backup, as the restores below do.
-        CancelHoldingObject = Backup
         ' The profile's own detail level applies during the run, and the previous level is
         ' restored at the end. A value outside the scrollbar's 1–6 range throws when assigned.
         Dim logLevelHold As Byte = CByte(LogFileDetailLevel.Value)
@@ -1213,7 +1211,6 @@ Public Class MainScreen
             ScreenMode = MainScreenMode.Working
             LogIt("Unzip backup Initiated..." & ProfileName, LogType.Information)
             Backup = New Exposed(_BackupProfiles.GetProfile(ProfileName))
-            CancelHoldingObject = Backup
             Backup.RestoreZipBackup()
             Application.DoEvents()
         Else
@@ -1270,7 +1267,6 @@ Public Class MainScreen
         Restore.Dispose()
         Restore = Nothing
         Backup = New Exposed(_BackupProfiles.GetProfile(ProfileToRestore))
-        CancelHoldingObject = Backup
         Backup.RestoreIncrementalBackup(RealSourceFolder)
         ScreenMode = MainScreenMode.PrepareToRest
         ScreenMode = MainScreenMode.Resting

@@ -11,10 +11,7 @@ Public Class Folders
     ''' </summary>
     Public Function GetRemoteTarget(ByVal Src As String) As String
         Try
-            Dim fileName As String = System.IO.Path.GetFileName(Src)
-            Dim fullPath As String = Src
-            Dim CleanFullPath As String = If(fullPath.EndsWith("\" & fileName), fullPath.Substring(0, fullPath.Length - fileName.Length - 1), fullPath)
-            Dim ParentFolder As String = GetParentFolderSource(CleanFullPath)
+            Dim ParentFolder As String = GetParentFolderSource(Src)
             Return Src.Replace(ParentFolder, ActiveFolders.Item(ParentFolder).Dst)
         Catch ex As Exception
             Return ""

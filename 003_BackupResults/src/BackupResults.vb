@@ -21,7 +21,6 @@ Public Class BackupResults
     Public Event ResultsOkClicked(ByVal SelectionList As ArrayList)
     Public Event ResultsCancelClicked()
     Private profile As Profiles.BackupProfileExposed
-    Private LastKeyPressed As Keys
     Private MultiSelectModeActive As Boolean = False
 
 
@@ -265,10 +264,6 @@ Public Class BackupResults
             Me.TreeGrid.ResumeLayout()
         End If
 
-    End Sub
-
-    Private Sub KeyPress2(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TreeGrid.KeyDown
-        LastKeyPressed = e.KeyCode
     End Sub
 
     Private Sub MouseDown2(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeGrid.MouseDown

@@ -60,17 +60,14 @@ Public Class ExtractIcon
             iconIntPtr = SHGetFileInfo(Path, 0, shfi, _
               Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
             tmpIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
-
-            GetIcon = tmpIcon.ToBitmap()
-            tmpIcon.Dispose()
         Else
             retVal = SHGetFileInfo(Path, 0, shfi, _
               Marshal.SizeOf(shfi), SHGFI_ICON)
             tmpIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
-
-            GetIcon = tmpIcon.ToBitmap()
-            tmpIcon.Dispose()
         End If
+
+        GetIcon = tmpIcon.ToBitmap()
+        tmpIcon.Dispose()
 
     End Function
 

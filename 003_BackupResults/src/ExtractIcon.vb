@@ -19,6 +19,13 @@ Public Class ExtractIcon
     ByVal uFlags As UInt32) As IntPtr
     End Function
 
+    ''' <summary>
+    ''' Frees an icon handle that the shell made.
+    ''' </summary>
+    <DllImport("User32.dll")> _
+    Public Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     Const SHGFI_ICON As Integer = &H100
     Const SHGFI_SMALLICON As Integer = &H1
     Const SHGFI_LARGEICON As Integer = &H0
@@ -68,6 +75,7 @@ Public Class ExtractIcon
 
         GetIcon = tmpIcon.ToBitmap()
         tmpIcon.Dispose()
+        DestroyIcon(shfi.hIcon)
 
     End Function
 

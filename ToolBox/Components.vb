@@ -2,10 +2,10 @@ Imports System
 Imports System.ComponentModel
 
 Public Class Components
-    Private WithEvents taskbarNotifier1 As New TaskBarNotifier
+    Private WithEvents Notifier As New TaskBarNotifier
     Public Event TextClick(ByVal sender As Object, ByVal e As EventArgs)
 
-#Region "1. Component Dims"
+#Region "Component Dims"
     Private _Label1 As String
     Private _Label2 As String
     Private _Email As String
@@ -30,20 +30,17 @@ Public Class Components
     Public Sub New()
         MyBase.New()
         Application.EnableVisualStyles()
-        ' Assigning a WithEvents field moves the Handles subscriptions to the new instance. The
-        ' one from the field initializer is left unused.
-        taskbarNotifier1 = New TaskBarNotifier
     End Sub
 
     Public Sub ChangeClosePicture(ByVal NewPic As Drawing.Bitmap, ByVal X As Integer, ByVal Y As Integer)
         ' Uses the same color value, (255, 0, 255), as every background bitmap in this class.
-        taskbarNotifier1.SetCloseBitmap(NewPic, Color.FromArgb(255, 0, 255), New Point(X, Y))
+        Notifier.SetCloseBitmap(NewPic, Color.FromArgb(255, 0, 255), New Point(X, Y))
     End Sub
 
     Public Sub ChangePopUpPicture(ByVal NewPic As Drawing.Bitmap, ByVal TitleRectangle As Rectangle, ByVal Textrectangle As Rectangle)
-        taskbarNotifier1.SetBackgroundBitmap(NewPic, Color.FromArgb(255, 0, 255))
-        taskbarNotifier1.TitleRectangle = TitleRectangle
-        taskbarNotifier1.TextRectangle = Textrectangle
+        Notifier.SetBackgroundBitmap(NewPic, Color.FromArgb(255, 0, 255))
+        Notifier.TitleRectangle = TitleRectangle
+        Notifier.TextRectangle = Textrectangle
     End Sub
 
     Public Sub ShowHelpMsg()
@@ -88,24 +85,24 @@ Public Class Components
     Public Function Icon(ByVal Name As String) As System.Drawing.Bitmap
     End Function
 
-    Private Sub Notifier_CloseButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles taskbarNotifier1.CloseButtonClick
+    Private Sub Notifier_CloseButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Notifier.CloseButtonClick
         Dim tbnSender As TaskBarNotifier = CType(sender, TaskBarNotifier)
         ' The sender is compared with the field because a handler could be attached to more than
         ' one notifier.
-        If tbnSender.Equals(taskbarNotifier1) Then
+        If tbnSender.Equals(Notifier) Then
         End If
     End Sub
 
-    Private Sub Notifier_TitleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles taskbarNotifier1.TitleClick
+    Private Sub Notifier_TitleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Notifier.TitleClick
         Dim tbnSender As TaskBarNotifier = CType(sender, TaskBarNotifier)
-        If tbnSender.Equals(taskbarNotifier1) Then
+        If tbnSender.Equals(Notifier) Then
             MsgBox("TaskBarNotifier 1: Title was clicked")
         End If
     End Sub
 
-    Private Sub Notifier_TextClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles taskbarNotifier1.TextClick
+    Private Sub Notifier_TextClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Notifier.TextClick
         Dim tbnSender As TaskBarNotifier = CType(sender, TaskBarNotifier)
-        If tbnSender.Equals(taskbarNotifier1) Then
+        If tbnSender.Equals(Notifier) Then
             ' Re-raised with Me as sender, so subscribers receive this component rather than the
             ' inner notifier.
             RaiseEvent TextClick(Me, New EventArgs)
@@ -124,19 +121,19 @@ Public Class Components
 
     Public Sub ShowDefaultPopUp()
         'Puts a image into the bg of the popup
-        taskbarNotifier1.SetBackgroundBitmap(New Bitmap(Me.GetType(), "skin.bmp"), Color.FromArgb(255, 0, 255))
+        Notifier.SetBackgroundBitmap(New Bitmap(Me.GetType(), "skin.bmp"), Color.FromArgb(255, 0, 255))
         'Close button of the popup
-        taskbarNotifier1.SetCloseBitmap(New Bitmap(Me.GetType(), "close.bmp"), Color.FromArgb(255, 0, 255), New Point(280, 57))
+        Notifier.SetCloseBitmap(New Bitmap(Me.GetType(), "close.bmp"), Color.FromArgb(255, 0, 255), New Point(280, 57))
         'Cordinats for the top of the popup 
-        taskbarNotifier1.TitleRectangle = New Rectangle(150, 57, 125, 28)
+        Notifier.TitleRectangle = New Rectangle(150, 57, 125, 28)
         'Cordinants for the text itself inside the popup
-        taskbarNotifier1.TextRectangle = New Rectangle(75, 92, 215, 55)
+        Notifier.TextRectangle = New Rectangle(75, 92, 215, 55)
         'Shows the default and set popup
         Me.ShowPopUp()
     End Sub
 
     Public Sub ShowPopUp()
-        With taskbarNotifier1
+        With Notifier
             If _BoxTitle.Length = 0 OrElse _BoxContent.Length = 0 Then
             End If
             .CloseButtonClickEnabled = _BoxCloseClickable

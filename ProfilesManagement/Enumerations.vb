@@ -173,7 +173,6 @@ Public Class Enumerations
         ''' </summary>
         Counter = 10
         Critical = 1
-        ERRORr = 1
         ErrorEvent = 1
         [Error] = 1
         WarningEvent = 2

@@ -58,7 +58,7 @@ Public Class GeneralConfiguration
             Catch ex As Exception
             End Try
         Catch ex As Exception
-            RaiseEvent BackupEventAlert("ABS failed to load configuration settings from ini file", ProfilesManagement.Enumerations.LogType.ERRORr)
+            RaiseEvent BackupEventAlert("ABS failed to load configuration settings from ini file", ProfilesManagement.Enumerations.LogType.[Error])
         End Try
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(_SystemOSculture)
     End Sub

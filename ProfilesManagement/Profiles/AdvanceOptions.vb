@@ -25,7 +25,7 @@ Namespace Profiles
      Public Sub LoadFilters(ByVal StringLine As String)
          FilterList.Clear()
          ' Comma-separated and trimmed. An empty line leaves one empty entry.
-         For Each Spliter As String In StringLine.Split(CType(",", Char))
+         For Each Spliter As String In StringLine.Split(","c)
              FilterList.Add(Spliter.Trim)
          Next
      End Sub

@@ -54,7 +54,7 @@ Public Class BackupProfileItems
 
     Public ReadOnly Property Count() As Integer
         Get
-            Return CType(Profiles.Count, Integer)
+            Return Profiles.Count
         End Get
     End Property
 
@@ -62,7 +62,7 @@ Public Class BackupProfileItems
 
         Get
 
-            Return CType(Profiles.ContainsKey(ProfileName), Boolean)
+            Return Profiles.ContainsKey(ProfileName)
 
 
         End Get

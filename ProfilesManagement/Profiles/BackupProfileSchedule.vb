@@ -101,22 +101,21 @@ Public Class BackupProfileSchedule
     ''' and 50000 gives "1Months 4 Days" (30-day months). Between 24 and 25 hours, or above 8765,
     ''' the result is "".
     ''' </summary>
-    Private Function GetHrsInFormat(ByVal Hrs As String) As String
+    Private Function GetHrsInFormat(ByVal Minutes As String) As String
 
-        Dim w As Double = CDbl(Hrs) / 60
+        Dim Hours As Double = CDbl(Minutes) / 60
         Dim Formated As String = ""
 
-        If w <= 0.01 Then
+        If Hours <= 0.01 Then
             Formated = "Now..."
-        ElseIf w >= 0.0 And w <= 0.9999999 Then
-            Dim i As Double = CDbl(Hrs)
-            Formated = i.ToString("#0.0 Min")
-        ElseIf w >= 1.0 And w <= 24.0 Then
-            Formated = w.ToString("#0.0 hrs")
-        ElseIf w >= 25.0 And w <= 744.0 Then
-            Formated = Int(w / 24.0) & "Days " & Int((w - Int(w / 24.0) * 24)) & "Hrs"
-        ElseIf w >= 745.0 And w <= 8765.0 Then
-            Formated = Int(w / 24.0 / 30.0) & "Months " & Int(((((w / 24.0 / 30.0) - Int(w / 24.0 / 30.0)) * 30))) & " Days"
+        ElseIf Hours >= 0.0 And Hours <= 0.9999999 Then
+            Formated = CDbl(Minutes).ToString("#0.0 Min")
+        ElseIf Hours >= 1.0 And Hours <= 24.0 Then
+            Formated = Hours.ToString("#0.0 hrs")
+        ElseIf Hours >= 25.0 And Hours <= 744.0 Then
+            Formated = Int(Hours / 24.0) & "Days " & Int((Hours - Int(Hours / 24.0) * 24)) & "Hrs"
+        ElseIf Hours >= 745.0 And Hours <= 8765.0 Then
+            Formated = Int(Hours / 24.0 / 30.0) & "Months " & Int(((((Hours / 24.0 / 30.0) - Int(Hours / 24.0 / 30.0)) * 30))) & " Days"
         Else
             'overfolw
         End If

@@ -26,7 +26,7 @@ Public Class NonGuiSupportedOptions
   ''' <summary>
   ''' <para>Represents the filter for the Livesync Add File memeber for LiveSync profile during execution.</para>
   ''' </summary>
-  Private LiveSync1Fil As String = "*.*"
+  Private LiveSyncFilter As String = "*.*"
 
   ''' <summary>
   ''' <para>Represents the log file detail level.</para>
@@ -108,14 +108,14 @@ Public Class NonGuiSupportedOptions
   ''' </summary>
   Public Property LiveSyncOneFilter() As String
     Get
-      Return LiveSync1Fil
+      Return LiveSyncFilter
     End Get
     Set(ByVal value As String)
       ' Nothing restores the match-all "*.*" filter; any other text, including empty, is kept.
       If value Is Nothing Then
-        LiveSync1Fil = "*.*"
+        LiveSyncFilter = "*.*"
       Else
-        LiveSync1Fil = value
+        LiveSyncFilter = value
       End If
     End Set
   End Property

@@ -58,7 +58,7 @@ Public Class CustomGroupBox
     ''' <summary>
     ''' Re-applies the current state once loaded, so GroupBoxSizeChanged is raised on every load.
     ''' </summary>
-    Private Sub UserControl1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CustomGroupBox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If _BoxExpanded Then
             Maximize_Click(New Object, New System.EventArgs)
         Else
@@ -270,7 +270,7 @@ Public Class CustomGroupBox
         ResumeLayout()
     End Sub
 
-    Private Sub AddingControlds(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
+    Private Sub AddingControls(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
         ' Controls added by users have no "internal" tag. They are raised above the skin pictures
         ' so CC does not cover them.
         If e.Control.Tag <> "internal" Then

@@ -116,8 +116,7 @@ Public Class Log
             LogMessage.Items.Remove(LogMessage.Items(0))
         End If
 
-        Dim Item As New ListViewItem
-        Item = LogMessage.Items.Add(" " & GetMessageType(MessageType).ToString)
+        Dim Item As ListViewItem = LogMessage.Items.Add(" " & GetMessageType(MessageType).ToString)
 
         If LogDate = "" And Message = "" Then
             ' Index 6 is the blank icon, used for lines with no date and no message.
@@ -197,14 +196,14 @@ Public Class Log
         ListViewToSort.ListViewItemSorter = Nothing
     End Sub
 
-    Private Sub ContactsListView_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LogMessage.ColumnClick
+    Private Sub LogMessage_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LogMessage.ColumnClick
         SortMyListView(LogMessage, e.Column, False, True)
     End Sub
 #End Region
 
 
 #Region "ListView Items ReSizing"
-    Private Sub ColumnSizeChanged2() Handles LogMessage.ColumnWidthChanging
+    Private Sub ColumnSizeChanging() Handles LogMessage.ColumnWidthChanging
         LogMessage.SuspendLayout()
     End Sub
     Private Sub ColumnSizeChanged(sender As Object, e As ColumnWidthChangedEventArgs) Handles LogMessage.ColumnWidthChanged
@@ -248,7 +247,7 @@ Public Class Log
         End If
     End Sub
 
-    Private Sub GroupEventsByCategoryToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles GroupMessagesToolStripMenuItem.Click
+    Private Sub GroupMessagesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles GroupMessagesToolStripMenuItem.Click
         ShowGroups = Not ShowGroups
         LogMessage.Update()
         If ShowGroups Then

@@ -139,16 +139,13 @@ Public Class BackupTree
         BTree.Nodes("Yearly").ToolTipText = "Yearly Profiles if active will be executed every year" & vbNewLine & "on the target month, at the designated day, on the designated time"
 
 
-        Dim _Frequency As Enumerations.BackUpType = 7
-
-
         For Each Profiles As ProfilesManagement.Profiles.BackupProfileExposed In Subs._BackupProfiles.GetAllProfiles
 
             ' Frequency.ToString must match one of the four group keys above. Any other name makes
             ' BTree.Nodes(key) return Nothing, and adding the profile throws.
             Dim _Parent As String = Profiles._Schedule.Frequency.ToString
 
-            ' Profiles in Sync_Local_Destination mode go under "Other" whatever their frequency,
+            ' Profiles in Live mode go under "Other" whatever their frequency,
             ' because they do not run on the schedule.
             If Profiles._AdvanceOptions.BackUpMode <> Enumerations.BackUpMode.Live Then
                 BTree.Nodes(Profiles._Schedule.Frequency.ToString).Nodes.Add(Profiles._ProfileName.ToString, Profiles._ProfileName.ToString, GetNodeIcon(Profiles))

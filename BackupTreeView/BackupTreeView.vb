@@ -42,7 +42,6 @@ Public Class BackupTreeView
         ' The first tree is added directly, not through DisplayType. ProfileDisplayChanged is not
         ' raised, the collapse flags are not applied, and every node is expanded.
         Dim tree As New BackupTree
-        Dim node As New TreeNode
         Me.BackupTree.Nodes.Add(tree.getTreeEnableDisable)
         Me.BackupTree.ExpandAll()
         ' These indexes follow the key order set in the designer's image list (13 is
@@ -228,7 +227,7 @@ Public Class BackupTreeView
 #End Region
 #Region "Treeview Events - Mouse, Drop etc"
 
-    Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BackupTree.MouseDown
+    Private Sub BackupTree_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BackupTree.MouseDown
         Dim node As TreeNode = Me.BackupTree.GetNodeAt(e.X, e.Y)
 
         If Not node Is Nothing Then
@@ -295,7 +294,7 @@ Public Class BackupTreeView
         End If
     End Sub
 
-    Private Sub TreeView1_NodeMouseHover(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs) Handles BackupTree.NodeMouseHover
+    Private Sub BackupTree_NodeMouseHover(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs) Handles BackupTree.NodeMouseHover
         Me.BackupTree.SuspendLayout()
         If Not e.Node Is Nothing Then
             ' Hover details are shown only for profile nodes and only while Show Information is
@@ -312,17 +311,17 @@ Public Class BackupTreeView
                     spc = ""
                 End If
 
-                Dim cn As ProfilesManagement.Profiles.BackupProfileExposed = Subs._BackupProfiles.GetProfile(e.Node.Text)
-                If cn._ProfileOK Then
-                    Me.Information.Text = getLine(spc + "Source: " + cn._SourceFolder) + vbCrLf + getLine(spc + "Destination: " + cn._DestinationFolder)
+                Dim Profile As ProfilesManagement.Profiles.BackupProfileExposed = Subs._BackupProfiles.GetProfile(e.Node.Text)
+                If Profile._ProfileOK Then
+                    Me.Information.Text = getLine(spc + "Source: " + Profile._SourceFolder) + vbCrLf + getLine(spc + "Destination: " + Profile._DestinationFolder)
                     Me.InformationIcon.Image = Me.BackupTreeIcons.Images(10)
                 Else
-                    Me.Information.Text = spc + "Health Problem: " + cn.GetProfileProblem.ToString
-                    If cn.GetProfileProblem = ProfilesManagement.Enumerations.ProfileHealth.ProfileDateTimeConflict Then
+                    Me.Information.Text = spc + "Health Problem: " + Profile.GetProfileProblem.ToString
+                    If Profile.GetProfileProblem = ProfilesManagement.Enumerations.ProfileHealth.ProfileDateTimeConflict Then
                         ' _ProfileTimeConflict needs a "|" with a ":" after it. Example:
                         ' "x|name:Other.bak" gives "name:Other.bak" after the first split and
                         ' "Other.bak" after the second. Fewer separators throw IndexOutOfRange.
-                        Me.Information.Text = Me.Information.Text + vbCrLf + spc + "With Profile: " + cn._ProfileTimeConflict.Split("|"c)(1).Trim.Split(":"c)(1)
+                        Me.Information.Text = Me.Information.Text + vbCrLf + spc + "With Profile: " + Profile._ProfileTimeConflict.Split("|"c)(1).Trim.Split(":"c)(1)
                     End If
                     Me.InformationIcon.Image = Me.BackupTreeIcons.Images(12)
                 End If
@@ -333,8 +332,8 @@ Public Class BackupTreeView
     End Sub
 
     Private Function getLine(ByVal Message As String) As String
-        Dim plengt As Integer
-        Dim pheight As Integer
+        Dim charactersFitted As Integer
+        Dim linesFilled As Integer
         Dim Temp As String = ""
         Using g As Graphics = Me.Information.CreateGraphics()
             Dim stringFormat As StringFormat = New StringFormat(StringFormatFlags.NoWrap)
@@ -342,13 +341,13 @@ Public Class BackupTreeView
             stringFormat.Alignment = StringAlignment.Near
             stringFormat.Trimming = StringTrimming.EllipsisCharacter
 
-            g.MeasureString(Message, Me.Information.Font, Me.Information.DisplayRectangle.Size, stringFormat, plengt, pheight)
+            g.MeasureString(Message, Me.Information.Font, Me.Information.DisplayRectangle.Size, stringFormat, charactersFitted, linesFilled)
         End Using
         ' charactersFitted comes from MeasureString with NoWrap and the text box size. Example: 40
         ' characters with 30 fitting gives the first 27 plus "...", 30 in all. At least three
         ' characters must fit, or Substring gets a negative length.
-        If (plengt < Message.Length) Then
-            Temp = Message.Substring(0, plengt - 3) + "..."
+        If (charactersFitted < Message.Length) Then
+            Temp = Message.Substring(0, charactersFitted - 3) + "..."
         Else
             Temp = Message
         End If
@@ -370,7 +369,7 @@ Public Class BackupTreeView
         End If
     End Sub
 
-    Private Sub BackupTree_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles BackupTree.AfterLabelEdit
+    Private Sub BackupTree_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles BackupTree.AfterLabelEdit
         ' A Nothing label means the edit was cancelled or left unchanged, so nothing is raised.
         If e.Label Is Nothing = False Then
             If e.Label.Length > 0 Then
@@ -389,8 +388,8 @@ Public Class BackupTreeView
 
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         If Not Me.BackupTree.SelectedNode Is Nothing AndAlso Not Me.BackupTree.SelectedNode.Parent Is Nothing Then
-            Dim tyn As MsgBoxResult = MsgBox("Are you sure you want to delet the Profile:  " + Me.BackupTree.SelectedNode.Text + "?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Delete Profile")
-            If tyn = MsgBoxResult.Yes Then
+            Dim Answer As MsgBoxResult = MsgBox("Are you sure you want to delet the Profile:  " + Me.BackupTree.SelectedNode.Text + "?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Delete Profile")
+            If Answer = MsgBoxResult.Yes Then
                 ' The event carries the name before the node is removed. The tree is not rebuilt
                 ' here, only the node is dropped from view.
                 RaiseEvent ProfileToDeleted(Me.BackupTree.SelectedNode.Text)
@@ -415,7 +414,7 @@ Public Class BackupTreeView
 #Region "Tree node drop down menu clicks"
 
     ''' <summary>
-    ''' SelectedNode is the profile that was right-clicked, set in TreeView1_MouseDown.
+    ''' SelectedNode is the profile that was right-clicked, set in BackupTree_MouseDown.
     ''' </summary>
     Private Sub RunToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RunToolStripMenuItem.Click
         RaiseEvent ProfileToRun(Me.BackupTree.SelectedNode.Text)
@@ -453,7 +452,7 @@ Public Class BackupTreeView
                 ' A node that is not a profile is opened as a file under StartupPath\Backups by
                 ' its text. Any failure to start, such as a group node with no such file, is
                 ' ignored.
-                ProfilesManagement.Desktop.Open(Application.StartupPath.ToString + "\Backups\" + selectedNode.Text)
+                ProfilesManagement.Desktop.Open(Application.StartupPath + "\Backups\" + selectedNode.Text)
             Catch exc As Exception
             End Try
         End If
@@ -475,7 +474,7 @@ Public Class BackupTreeView
         DisplayType = DisplayMode.Encripted
     End Sub
 
-    Private Sub SortByToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SortByStatusToolStripMenuItem.Click
+    Private Sub SortByStatusToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SortByStatusToolStripMenuItem.Click
         DisplayType = DisplayMode.EnableDisable
     End Sub
 

@@ -28,8 +28,8 @@ Module Subs
         AppPath = Application.StartupPath
         ' Names keep their case, as file names do: "Daily.bak" with ".log" gives "Daily.log".
         ' Every ".bak" is replaced, and a name without ".bak" is checked as it is.
-        If System.IO.File.Exists(AppPath & "\Backups\" & ProfileName.Replace(".bak", Extension).ToString) Then
-            CheckFileExist = ProfileName.Replace(".bak", Extension).ToString
+        If System.IO.File.Exists(AppPath & "\Backups\" & ProfileName.Replace(".bak", Extension)) Then
+            CheckFileExist = ProfileName.Replace(".bak", Extension)
         Else
             CheckFileExist = ""
         End If

@@ -1,8 +1,14 @@
+#Region "Imports"
+
+Imports System.Xml.XPath
+Imports Microsoft.Win32
 Imports System.Net.Mail
 Imports ProfilesManagement.Profiles
-Imports ProfilesManagement.Managment
 Imports System.IO
 Imports System.ComponentModel
+
+
+#End Region
 
 
 Public Delegate Sub BackupEventAlertEventHandler(ByVal Message As String, ByVal ErrorType As ProfilesManagement.Enumerations.LogType)

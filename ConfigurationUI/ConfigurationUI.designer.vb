@@ -105,8 +105,8 @@ Partial Class ConfigurationUI
         Me.PictureBox15 = New System.Windows.Forms.PictureBox
         Me.PictureBox16 = New System.Windows.Forms.PictureBox
         Me.GroupBox11 = New System.Windows.Forms.GroupBox
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.BrowseDestinationFolder = New System.Windows.Forms.Button
+        Me.BrowseSourceFolder = New System.Windows.Forms.Button
         Me.DestinationFolder = New System.Windows.Forms.TextBox
         Me.Label13 = New System.Windows.Forms.Label
         Me.SourceFolder = New System.Windows.Forms.TextBox
@@ -1303,8 +1303,8 @@ Partial Class ConfigurationUI
         Me.GroupBox11.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GroupBox11.BackColor = System.Drawing.Color.Transparent
-        Me.GroupBox11.Controls.Add(Me.Button2)
-        Me.GroupBox11.Controls.Add(Me.Button1)
+        Me.GroupBox11.Controls.Add(Me.BrowseDestinationFolder)
+        Me.GroupBox11.Controls.Add(Me.BrowseSourceFolder)
         Me.GroupBox11.Controls.Add(Me.DestinationFolder)
         Me.GroupBox11.Controls.Add(Me.Label13)
         Me.GroupBox11.Controls.Add(Me.SourceFolder)
@@ -1316,23 +1316,23 @@ Partial Class ConfigurationUI
         Me.GroupBox11.TabStop = False
         Me.GroupBox11.Text = "             Source and Destination Folder Configuration"
         '
-        'Button2
+        'BrowseDestinationFolder
         '
-        Me.Button2.Location = New System.Drawing.Point(381, 75)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(29, 23)
-        Me.Button2.TabIndex = 12
-        Me.Button2.Text = "..."
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.BrowseDestinationFolder.Location = New System.Drawing.Point(381, 75)
+        Me.BrowseDestinationFolder.Name = "BrowseDestinationFolder"
+        Me.BrowseDestinationFolder.Size = New System.Drawing.Size(29, 23)
+        Me.BrowseDestinationFolder.TabIndex = 12
+        Me.BrowseDestinationFolder.Text = "..."
+        Me.BrowseDestinationFolder.UseVisualStyleBackColor = True
         '
-        'Button1
+        'BrowseSourceFolder
         '
-        Me.Button1.Location = New System.Drawing.Point(381, 39)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(29, 23)
-        Me.Button1.TabIndex = 11
-        Me.Button1.Text = "..."
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BrowseSourceFolder.Location = New System.Drawing.Point(381, 39)
+        Me.BrowseSourceFolder.Name = "BrowseSourceFolder"
+        Me.BrowseSourceFolder.Size = New System.Drawing.Size(29, 23)
+        Me.BrowseSourceFolder.TabIndex = 11
+        Me.BrowseSourceFolder.Text = "..."
+        Me.BrowseSourceFolder.UseVisualStyleBackColor = True
         '
         'DestinationFolder
         '

@@ -104,8 +104,8 @@ Partial Public Class ConfigurationUI
     Friend WithEvents PictureBox15 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox16 As System.Windows.Forms.PictureBox
     Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents BrowseDestinationFolder As System.Windows.Forms.Button
+    Friend WithEvents BrowseSourceFolder As System.Windows.Forms.Button
     Friend WithEvents DestinationFolder As System.Windows.Forms.TextBox
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents SourceFolder As System.Windows.Forms.TextBox

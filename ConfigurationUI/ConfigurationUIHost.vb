@@ -99,8 +99,7 @@ Partial Public Class ConfigurationUI
 
     Public WriteOnly Property LoadProfileFromName() As String
         Set(ByVal value As String)
-            Dim tmp As New ProfilesManagement.Profiles.BackupProfileExposed(value)
-            BackupProfile = tmp
+            BackupProfile = New ProfilesManagement.Profiles.BackupProfileExposed(value)
             LoadProfile(BackupProfile)
             BackupProfile._Schedule.GetProfileCountDown()
         End Set
@@ -338,11 +337,11 @@ Partial Public Class ConfigurationUI
 
 #Region "Options that govern other options"
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+    Private Sub BrowseSourceFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseSourceFolder.Click
         If FolderBrowser.ShowDialog() = DialogResult.OK Then SourceFolder.Text = FolderBrowser.SelectedPath
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+    Private Sub BrowseDestinationFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseDestinationFolder.Click
         If FolderBrowser.ShowDialog() = DialogResult.OK Then DestinationFolder.Text = FolderBrowser.SelectedPath
     End Sub
 

@@ -38,7 +38,7 @@ Public Class ConfigurationUITests
         Dim Scratch As String = FreshFolders()
         Dim Window As ABS.ProfileConfiguration = Nothing
         Dim Screen As ConfigurationUI.ConfigurationUI = OpenScreen(Window)
-        Dim Browse As Button = Find(Of Button)(Screen, "Button1")
+        Dim Browse As Button = Find(Of Button)(Screen, "BrowseSourceFolder")
         Assert.InRange(Browse.Right, 0, Browse.Parent.ClientSize.Width)
         Type(Screen, "ProfileName", "nightly")
         Type(Screen, "SourceFolder", MakeTree(Path.Combine(Scratch, "src")))

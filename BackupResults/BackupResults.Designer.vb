@@ -27,7 +27,7 @@ Partial Class BackupResults
         Me.TreeGrid = New AdvancedDataGridView.TreeGridView
         Me.checkmark = New System.Windows.Forms.DataGridViewCheckBoxColumn
         Me.FileStructure = New AdvancedDataGridView.TreeGridColumn
-        Me.Size = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.FileSize = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DateAction = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Menu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.SelectToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -60,7 +60,7 @@ Partial Class BackupResults
         Me.TreeGrid.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.TreeGrid.CellBorderStyle = System.Windows.Forms.DataGridViewCellBorderStyle.None
         Me.TreeGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.TreeGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.checkmark, Me.FileStructure, Me.Size, Me.DateAction})
+        Me.TreeGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.checkmark, Me.FileStructure, Me.FileSize, Me.DateAction})
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle1.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -97,14 +97,14 @@ Partial Class BackupResults
         Me.FileStructure.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.FileStructure.Width = 75
         '
-        'Size
+        'FileSize
         '
-        Me.Size.FillWeight = 44.61731!
-        Me.Size.HeaderText = "Size"
-        Me.Size.Name = "Size"
-        Me.Size.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.Size.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.Size.Width = 33
+        Me.FileSize.FillWeight = 44.61731!
+        Me.FileSize.HeaderText = "Size"
+        Me.FileSize.Name = "FileSize"
+        Me.FileSize.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.FileSize.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.FileSize.Width = 33
         '
         'DateAction
         '
@@ -227,7 +227,7 @@ Partial Class BackupResults
     Friend WithEvents UnselectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents checkmark As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents FileStructure As AdvancedDataGridView.TreeGridColumn
-    Friend WithEvents Size As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FileSize As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DateAction As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents SelectAllFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -92,7 +92,6 @@ Public Class BackupResults
             Dim extractico As New ExtractIcon
 
             If tmpTreeNode Is Nothing Then
-                Node = New AdvancedDataGridView.TreeGridNode
                 Node = TreeGrid.Nodes.Add(False, FTPpath, "Root")
                 Node.Image = extractico.GetIcon(X.FullName, ExtractIcon.IconSize.Small_16x16)
                 Node.Tag = FTPpath
@@ -182,7 +181,6 @@ Public Class BackupResults
             Dim extractico As New ExtractIcon
 
             If tmpTreeNode Is Nothing Then
-                Node = New AdvancedDataGridView.TreeGridNode
                 Node = TreeGrid.Nodes.Add(False, X.Name, "Root")
                 Node.Image = extractico.GetIcon(X.FullName, ExtractIcon.IconSize.Small_16x16)
                 Node.Tag = X.FullName
@@ -211,8 +209,6 @@ Public Class BackupResults
                                                     "be accessed, check file permissions", Enumerations.LogType.Warning)
                 End Try
             Next
-
-            Dim ldb = X.GetFiles("*.*")
 
             Dim Size As New BackupCore.FileSize
             For Each infoFile As FileInfo In X.GetFiles
@@ -266,12 +262,12 @@ Public Class BackupResults
 
     End Sub
 
-    Private Sub MouseDown2(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeGrid.MouseDown
+    Private Sub TreeGrid_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeGrid.MouseDown
         ' A left click counts as multi-select only while Ctrl is held.
         MultiSelectModeActive = (e.Button = MouseButtons.Left And (Control.ModifierKeys And Keys.Control) = Keys.Control)
     End Sub
 
-    Private Sub TreeGrid_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles TreeGrid.CellMouseDown
+    Private Sub TreeGrid_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles TreeGrid.CellMouseDown
         Try
             ' A plain click replaces the selection with the clicked row and makes it SelectedNode.
             ' During multi-select, SelectedNode keeps the last singly clicked row, and the menu
@@ -419,7 +415,7 @@ Public Class BackupResults
 
         RaiseEvent ResultsOkClicked(GetSelectedItems)
     End Sub
-    Property RestoteTitle()
+    Property RestoreTitle()
         Set(ByVal value)
             ' The leading spaces leave room for the arrow image drawn at the left of the label.
             ' The getter trims them off again, along with any spaces the caller gave.
@@ -434,7 +430,7 @@ Public Class BackupResults
         If e.ColumnIndex = 0 Then
             ' Only Checked leads to unchecking. Unchecked and Indeterminate rows both become
             ' Checked.
-            If SelectedNode.Cells(0).Value = CheckState.Checked Or SelectedNode.Cells(0).Value = CheckState.Checked Then
+            If SelectedNode.Cells(0).Value = CheckState.Checked Then
                 SelectItems(CheckState.Unchecked)
                 SelectAllParentNodes(SelectedNode.Parent)
             Else

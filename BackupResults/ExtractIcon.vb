@@ -55,20 +55,15 @@ Public Class ExtractIcon
     ''' </summary>
     Public Function GetIcon(ByVal GetIconPath As String, ByVal Size As IconSize) As Bitmap
 
-        Dim Path As String
-        Dim retVal As IntPtr
-        Dim iconIntPtr As IntPtr
-
         Dim tmpIcon As System.Drawing.Icon
         Dim shfi As SHFILEINFO = New SHFILEINFO()
 
-        Path = GetIconPath
         If Size = IconSize.Small_16x16 Then
-            iconIntPtr = SHGetFileInfo(Path, 0, shfi, _
+            SHGetFileInfo(GetIconPath, 0, shfi, _
               Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
             tmpIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
         Else
-            retVal = SHGetFileInfo(Path, 0, shfi, _
+            SHGetFileInfo(GetIconPath, 0, shfi, _
               Marshal.SizeOf(shfi), SHGFI_ICON)
             tmpIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
         End If
@@ -86,19 +81,16 @@ Public Class ExtractIcon
     ''' </summary>
     Public Function GetFTPicon(ByVal FTPpath As String, ByVal LocalBasePath As String, ByVal IsFolder As Boolean) As Bitmap
         Dim TargetPath As String
-        Dim protoBmp As Bitmap
         TargetPath = LocalBasePath & FTPpath.Replace("/", "\")
         If IsFolder Then
             If Directory.Exists(TargetPath) Then
-                protoBmp = GetIcon(TargetPath, IconSize.Small_16x16)
-                Return protoBmp
+                Return GetIcon(TargetPath, IconSize.Small_16x16)
             Else
                 Return My.Resources.add
             End If
         Else
             If File.Exists(TargetPath) Then
-                protoBmp = GetIcon(TargetPath, IconSize.Small_16x16)
-                Return protoBmp
+                Return GetIcon(TargetPath, IconSize.Small_16x16)
             Else
                 Return My.Resources.arrow_right
             End If
@@ -109,21 +101,18 @@ Public Class ExtractIcon
     ''' SrcBasePath "C:\Data\Docs" and DstRootPath "D:\Bak", "D:\Bak\Docs\x.txt" becomes
     ''' "C:\Data\Docs\x.txt". SrcBasePath must contain a path separator, otherwise Substring(-1) throws.
     ''' </summary>
-    Public Function GetHDicon(ByVal FTPpath As String, ByVal SrcBasePath As String, ByVal DstRootPath As String, ByVal IsFolder As Boolean) As Bitmap
+    Public Function GetHDicon(ByVal BackupPath As String, ByVal SrcBasePath As String, ByVal DstRootPath As String, ByVal IsFolder As Boolean) As Bitmap
         Dim TargetPath As String
-        Dim protoBmp As Bitmap
-        TargetPath = FTPpath.Replace(DstRootPath & SrcBasePath.Substring(SrcBasePath.LastIndexOfAny("\/".ToCharArray)), SrcBasePath)
+        TargetPath = BackupPath.Replace(DstRootPath & SrcBasePath.Substring(SrcBasePath.LastIndexOfAny("\/".ToCharArray)), SrcBasePath)
         If IsFolder Then
             If Directory.Exists(TargetPath) Then
-                protoBmp = GetIcon(TargetPath, IconSize.Small_16x16)
-                Return protoBmp
+                Return GetIcon(TargetPath, IconSize.Small_16x16)
             Else
                 Return My.Resources.add
             End If
         Else
             If File.Exists(TargetPath) Then
-                protoBmp = GetIcon(TargetPath, IconSize.Small_16x16)
-                Return protoBmp
+                Return GetIcon(TargetPath, IconSize.Small_16x16)
             Else
                 Return My.Resources.arrow_right
             End If

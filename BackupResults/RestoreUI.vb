@@ -37,8 +37,8 @@ Public Class RestoreUI
         UI.MinimizeBox = False
         UI.MaximizeBox = False
 
-        UIcontrol.LoadHDmode = Path.ToString
-        UIcontrol.RestoteTitle = Title.ToString
+        UIcontrol.LoadHDmode = Path
+        UIcontrol.RestoreTitle = Title
         UIcontrol.Dock = Windows.Forms.DockStyle.Fill
         ' Adds 30 to the control's minimum width and the OK button's height plus 10 to its height.
         ' For example, 300x200 with a 23-pixel button gives 330x233.
@@ -70,7 +70,7 @@ Public Class RestoreUI
 
         UIcontrol.SetProfileToLoadTree = DirectCast(profile, ProfilesManagement.Profiles.BackupProfileExposed)
         ProfileLoaded = profile._ProfileName
-        UIcontrol.RestoteTitle = Title.ToString
+        UIcontrol.RestoreTitle = Title
         UIcontrol.Dock = Windows.Forms.DockStyle.Fill
         UI.MinimumSize = New Size(UIcontrol.MinimumSize.Width + 30, UIcontrol.MinimumSize.Height + UIcontrol.ok.Height + 10)
 

@@ -33,13 +33,13 @@ Module Crypto
         Next
         Dim shaObject As New SHA512Managed
         Dim bytDigest As Byte() = shaObject.ComputeHash(bytFromPassword)
-        Dim bytResult2(15) As Byte
+        Dim bytResult(15) As Byte
         For i As Integer = 32 To 47
 
-            bytResult2(i - 32) = bytDigest(i)
+            bytResult(i - 32) = bytDigest(i)
 
         Next
-        Return bytResult2
+        Return bytResult
     End Function
     Private Function CreateKey(ByVal strPassword As String) As Byte()
         'Purpose:   Creates a Symmetric (secret) key based 
@@ -54,31 +54,31 @@ Module Crypto
         Next
         Dim shaObject As New SHA512Managed
         Dim bytDigest() As Byte = shaObject.ComputeHash(bytFromPassword)
-        Dim bytResult2(31) As Byte
+        Dim bytResult(31) As Byte
         For i As Integer = 0 To 31
 
-            bytResult2(i) = bytDigest(i)
+            bytResult(i) = bytDigest(i)
 
         Next
-        Return bytResult2
+        Return bytResult
     End Function
 
     Public Sub CryptFile(ByVal Filename As String, ByVal Password As String, ByVal Origin As String, ByVal Destination As String)
         Dim s1 As System.IO.FileStream = Nothing, s2 As System.IO.FileStream = Nothing
         Try
             Dim myCipher As New RijndaelManaged
-            Dim cryptoStream1 As CryptoStream
+            Dim cryptoStream As CryptoStream
             Dim ICryptoTransform As ICryptoTransform
             myCipher.Key = CreateKey(Password)
             myCipher.IV = CreateIV(Password)
             ICryptoTransform = myCipher.CreateEncryptor(myCipher.Key, myCipher.IV)
             s1 = New System.IO.FileStream(Origin & "\" & Filename, FileMode.Open, FileAccess.Read)
             s2 = New System.IO.FileStream(Destination & "\" & Filename & ".enc", FileMode.Create, FileAccess.Write)
-            cryptoStream1 = New CryptoStream(s2, ICryptoTransform, CryptoStreamMode.Write)
+            cryptoStream = New CryptoStream(s2, ICryptoTransform, CryptoStreamMode.Write)
             Dim bytIn(CInt(s1.Length - 1)) As Byte
             s1.Read(bytIn, 0, bytIn.Length)
-            cryptoStream1.Write(bytIn, 0, bytIn.Length)
-            cryptoStream1.Close()
+            cryptoStream.Write(bytIn, 0, bytIn.Length)
+            cryptoStream.Close()
             s1.Close()
             s2.Close()
             IO.File.SetLastWriteTime(Destination & "\" & Filename & ".enc", IO.File.GetLastWriteTime(Origin & "\" & Filename))
@@ -100,7 +100,7 @@ Module Crypto
         Dim s1 As System.IO.FileStream = Nothing, s2 As System.IO.FileStream = Nothing
         Try
             Dim myCipher As New RijndaelManaged
-            Dim cryptoStream2 As CryptoStream
+            Dim cryptoStream As CryptoStream
             Dim ICryptoTransform As ICryptoTransform
             Dim OutPutFilename As String = Filename.Replace(Path.GetExtension(Filename), "")
             myCipher.Key = CreateKey(Password)
@@ -108,11 +108,11 @@ Module Crypto
             ICryptoTransform = myCipher.CreateDecryptor(myCipher.Key, myCipher.IV)
             s1 = New System.IO.FileStream(Destination & "\" & Filename, FileMode.Open, FileAccess.Read)
             s2 = New System.IO.FileStream(Origin & "\" & OutPutFilename, FileMode.Create, FileAccess.Write)
-            cryptoStream2 = New CryptoStream(s2, ICryptoTransform, CryptoStreamMode.Write)
+            cryptoStream = New CryptoStream(s2, ICryptoTransform, CryptoStreamMode.Write)
             Dim bytIn(CInt(s1.Length - 1)) As Byte
             s1.Read(bytIn, 0, bytIn.Length)
-            cryptoStream2.Write(bytIn, 0, bytIn.Length)
-            cryptoStream2.Close()
+            cryptoStream.Write(bytIn, 0, bytIn.Length)
+            cryptoStream.Close()
             s1.Close()
             s2.Close()
             IO.File.SetLastWriteTime(Origin & "\" & OutPutFilename, IO.File.GetLastWriteTime(Destination & "\" & Filename))

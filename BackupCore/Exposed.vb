@@ -69,7 +69,7 @@ Public Class Exposed
             RaiseEvent BackupEventAlert(" § Incremental backup started for [ " & Profile._ProfileName & " ]", LogType.InfoEvent)
 
             'Show Configuration
-            ShowShowBackupDetails()
+            ShowBackupDetails()
 
             'Create detination folder if not existent
             If (Profile._Schedule.TypeOfBackup = ProfilesManagement.Enumerations.BackUpType.DirectCopy _
@@ -89,7 +89,7 @@ Public Class Exposed
             End If
 
             'Get the sorce directory structure and then pass it to backup 
-            ReadSourceFolderStrcuture()
+            ReadSourceFolderStructure()
 
             ' With LogType.ProgressBar, the message carries the percent (0 to 100) as text.
             RaiseEvent BackupEventAlert(0, LogType.ProgressBar)
@@ -159,7 +159,7 @@ Public Class Exposed
             RaiseEvent BackupEventAlert(" ZIP Backup initiated: " & Profile._ProfileName & " to Destination Folder", LogType.InfoEvent)
             RaiseEvent BackupEventAlert(" Calculating files and folders to backup...", LogType.InfoEvent)
 
-            ReadSourceFolderStrcuture()
+            ReadSourceFolderStructure()
 
             RaiseEvent BackupEventAlert(" Compresing Files...", LogType.InfoEvent)
             ' Zips the whole source folder, not only the changed objects. The structure read above
@@ -296,7 +296,7 @@ Public Class Exposed
     ''' <summary>This will read the current full folders/files structure at source and for selected profile.</summary>
     ''' <returns> Void</returns> 
     ''' ------------------------------------------------------------------------------------------------------
-    Private Sub ReadSourceFolderStrcuture()
+    Private Sub ReadSourceFolderStructure()
         RaiseEvent BackupEventAlert("-----[ Backup Analisys ]---------------------->", LogType.InfoEvent)
         RaiseEvent BackupEventAlert(" Reading Source Folder Structure...", LogType.InfoEvent)
         BaseFolder = New FolderItem
@@ -424,19 +424,19 @@ Public Class Exposed
     ''' <summary>This will write the last backup state of the selected profile</summary>
     ''' <returns>Void</returns> 
     ''' ------------------------------------------------------------------------------------------------------
-    Private Sub WriteBackupScan(ByVal ProfileName As ProfilesManagement.Profiles.BackupProfileExposed, ByVal SourceDirectory As FolderItem)
+    Private Sub WriteBackupScan(ByVal ScanProfile As ProfilesManagement.Profiles.BackupProfileExposed, ByVal SourceDirectory As FolderItem)
 
-        Dim LastBackupScanFileName As String = System.IO.Path.GetFileNameWithoutExtension(ProfileName._ProfileName) & ".scn"
+        Dim LastBackupScanFileName As String = System.IO.Path.GetFileNameWithoutExtension(ScanProfile._ProfileName) & ".scn"
 
         Try
-            If ProfileName._NonUIsupported.DriveSerialNumber = "" Then
+            If ScanProfile._NonUIsupported.DriveSerialNumber = "" Then
                 Try
-                    Dim EquipData As String = ProfileName._NonUIsupported.GetDriveSerial
+                    Dim EquipData As String = ScanProfile._NonUIsupported.GetDriveSerial
                     ' GetDriveSerial must return at least three "|"-separated parts. Fewer parts
                     ' throw here, and the inner Catch only reports the error.
-                    ProfileName._NonUIsupported.DriveProperties.DiskUniqueNumberIdentifier = EquipData.Split("|")(0).Trim
-                    ProfileName._NonUIsupported.DriveProperties.DriveModel = EquipData.Split("|")(1).Trim
-                    ProfileName._NonUIsupported.DriveProperties.DriveType = EquipData.Split("|")(2).Trim
+                    ScanProfile._NonUIsupported.DriveProperties.DiskUniqueNumberIdentifier = EquipData.Split("|")(0).Trim
+                    ScanProfile._NonUIsupported.DriveProperties.DriveModel = EquipData.Split("|")(1).Trim
+                    ScanProfile._NonUIsupported.DriveProperties.DriveType = EquipData.Split("|")(2).Trim
                     ' All shown callers pass the Profile field, so saving Profile saves the drive
                     ' values set above.
                     If Not Profile.SaveProfile Then RaiseEvent BackupEventAlert("Failed to Save Disk fingerprint to profile.", LogType.ErrorEvent)
@@ -444,11 +444,11 @@ Public Class Exposed
                     RaiseEvent BackupEventAlert("ABS failed to get Drive unique number identifier. This could create problems later.", LogType.ErrorEvent)
                     MsgBox("ABS failed to get Drive unique number identifier. This could create problems later.", MsgBoxStyle.Critical, "Error to gather drive information")
                 End Try
-            ElseIf ProfileName._NonUIsupported.DriveProperties.DriveModel = "NotDecoded" Then
-                Dim EquipData As String = ProfileName._NonUIsupported.GetDriveSerial
-                ProfileName._NonUIsupported.DriveProperties.DiskUniqueNumberIdentifier = EquipData.Split("|")(0).Trim
-                ProfileName._NonUIsupported.DriveProperties.DriveModel = EquipData.Split("|")(1).Trim
-                ProfileName._NonUIsupported.DriveProperties.DriveType = EquipData.Split("|")(2).Trim
+            ElseIf ScanProfile._NonUIsupported.DriveProperties.DriveModel = "NotDecoded" Then
+                Dim EquipData As String = ScanProfile._NonUIsupported.GetDriveSerial
+                ScanProfile._NonUIsupported.DriveProperties.DiskUniqueNumberIdentifier = EquipData.Split("|")(0).Trim
+                ScanProfile._NonUIsupported.DriveProperties.DriveModel = EquipData.Split("|")(1).Trim
+                ScanProfile._NonUIsupported.DriveProperties.DriveType = EquipData.Split("|")(2).Trim
             End If
 
             Dim fileWriter As Integer
@@ -458,13 +458,13 @@ Public Class Exposed
             FileOpen(fileWriter, ApplicationStartupPath & "\Backups\" & LastBackupScanFileName, OpenMode.Output, OpenAccess.Write, OpenShare.Default)
 
             'Write Profile Header Information
-            PrintLine(fileWriter, "Source= " & ProfileName._SourceFolder)
-            PrintLine(fileWriter, "Destination= " & ProfileName._DestinationFolder)
+            PrintLine(fileWriter, "Source= " & ScanProfile._SourceFolder)
+            PrintLine(fileWriter, "Destination= " & ScanProfile._DestinationFolder)
             PrintLine(fileWriter, "Files/Folders Moved= " & ObjectsToBackup.Count & "        This number represent actual ABS move/copy actions")
             PrintLine(fileWriter, "Files/Folders Deleted= " & ObjectsDeleted.Count & "        This number represent files detected as deleted, not ABS actions")
-            PrintLine(fileWriter, "Disk Unique ID = " & ProfileName._NonUIsupported.DriveSerialNumber.ToString & _
-                                                      "  |  " & ProfileName._NonUIsupported.DriveProperties.DriveModel & _
-                                                      "  |  " & ProfileName._NonUIsupported.DriveProperties.DriveType)
+            PrintLine(fileWriter, "Disk Unique ID = " & ScanProfile._NonUIsupported.DriveSerialNumber.ToString & _
+                                                      "  |  " & ScanProfile._NonUIsupported.DriveProperties.DriveModel & _
+                                                      "  |  " & ScanProfile._NonUIsupported.DriveProperties.DriveType)
             PrintLine(fileWriter, vbCrLf & vbCrLf)
             PrintLine(fileWriter, "Target File/Folder | Object Type | Object Action | Last Written Time | Last Backup Time")
 
@@ -551,12 +551,10 @@ Public Class Exposed
 
     ''' <summary>Remove item from deleted item's list, in case it was configured not to be deleted at Destination but exist at source</summary>
     Private Sub RemoveItemFromDeletedItems(ByVal RelativePath As String)
-        Dim Counter As Integer = -1
         ' Only the status changes and nothing is removed from the list. The caller is enumerating
         ' ObjectsDeleted, and removing an item would make its For Each throw
         ' InvalidOperationException. A NoChange item is then left out of the .del report.
         For Each fse As PathObject In ObjectsDeleted
-            Counter += 1
             If fse.ObjectRelativePath = RelativePath Then
                 fse.ObjectStatus = BackupObjectStatus.NoChange
                 Exit For
@@ -613,20 +611,20 @@ Public Class Exposed
 
     Private Function GetFinalBackupCountMessage() As String
         Dim NewFolders As Integer = GetNumberObjectsProcessed(ObjectType.Folder, BackupObjectStatus.Created)
-        Dim NewUpdatedUpdate As Integer = GetNumberObjectsProcessed(ObjectType.File, BackupObjectStatus.Updated)
+        Dim UpdatedFiles As Integer = GetNumberObjectsProcessed(ObjectType.File, BackupObjectStatus.Updated)
 
         Dim Results As String = ""
         ' For example, 4 updated files and 2 new folders give "4 Files moved, and 2 Folders
         ' created at destination".
         If NewFolders > 0 Then
-            If NewUpdatedUpdate > 0 Then
-                Results = NewUpdatedUpdate & " Files moved, and " & NewFolders & " Folders created at destination"
+            If UpdatedFiles > 0 Then
+                Results = UpdatedFiles & " Files moved, and " & NewFolders & " Folders created at destination"
             Else
                 Results = NewFolders & " Folders created at Destiation"
             End If
         Else
-            If NewUpdatedUpdate > 0 Then
-                Results = NewUpdatedUpdate & " Files moved to Destiation"
+            If UpdatedFiles > 0 Then
+                Results = UpdatedFiles & " Files moved to Destiation"
             Else
                 Results = ""
             End If
@@ -650,7 +648,7 @@ Public Class Exposed
         End If
     End Sub
 
-    Private Sub ShowShowBackupDetails()
+    Private Sub ShowBackupDetails()
         RaiseEvent BackupEventAlert("-----[ Configuration ]------------------------>", LogType.ImportatntInfoEvent)
         RaiseEvent BackupEventAlert(" §- Source: " & Profile._SourceFolder, LogType.ImportatntInfoEvent)
         RaiseEvent BackupEventAlert(" §- Destination: " & Profile._DestinationFolder, LogType.ImportatntInfoEvent)

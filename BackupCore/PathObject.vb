@@ -48,11 +48,11 @@ Public Class PathObject
     ''' An unknown enum name or fewer than four fields throws.
     ''' </summary>
     Private Sub ProcessProfileLine(ReadLine As String, BackupRoot As String)
-        ObjectRelativePath = ReadLine.ToString.Split(Chr(124))(0)
+        ObjectRelativePath = ReadLine.Split("|"c)(0)
         ObjectFullPath = BackupRoot & ObjectRelativePath
         ObjectName = ObjectFullPath.Substring(ObjectFullPath.LastIndexOf("\") + 1)
-        ObjectType = CType([Enum].Parse(GetType(Enumerations.ObjectType), ReadLine.ToString.Split(Chr(124))(1)), Enumerations.ObjectType)
-        ObjectStatus = CType([Enum].Parse(GetType(Enumerations.BackupObjectStatus), ReadLine.ToString.Split(Chr(124))(2)), Enumerations.BackupObjectStatus)
-        LastTimeWrittenDate = CType(ReadLine.ToString.Split(Chr(124))(3), Date)
+        ObjectType = CType([Enum].Parse(GetType(Enumerations.ObjectType), ReadLine.Split("|"c)(1)), Enumerations.ObjectType)
+        ObjectStatus = CType([Enum].Parse(GetType(Enumerations.BackupObjectStatus), ReadLine.Split("|"c)(2)), Enumerations.BackupObjectStatus)
+        LastTimeWrittenDate = CType(ReadLine.Split("|"c)(3), Date)
     End Sub
 End Class

@@ -137,21 +137,17 @@ Public Class LiveUpdateLog
             ' as no update.
             Exit Sub
         End Try
-        Dim FileLength As Int64 = WebResponce.ContentLength
         Dim WriteStream As New System.IO.FileStream(LocalFile, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
-        Dim ProgressChange As Double = -1
-        Dim ProgressPercentage As Integer = Nothing
         RaiseEvent BackupEventAlert("Requesting update information ", ProfilesManagement.Enumerations.LogType.Debug)
         Try
             Do
-                Dim ReadedBytes(4095) As Byte
-                Dim get_ReadedBytes = WebResponce.GetResponseStream.Read(ReadedBytes, Nothing, 4096)
+                Dim Buffer(4095) As Byte
+                Dim BytesRead = WebResponce.GetResponseStream.Read(Buffer, 0, 4096)
 
 
-                ProgressPercentage += get_ReadedBytes
                 ' Read returns 0 only at the end of the response.
-                If get_ReadedBytes = Nothing Then Exit Do
-                WriteStream.Write(ReadedBytes, 0, get_ReadedBytes)
+                If BytesRead = 0 Then Exit Do
+                WriteStream.Write(Buffer, 0, BytesRead)
             Loop
         Finally
             ' Also when the connection breaks, so the file is not left open.
@@ -190,11 +186,11 @@ Public Class LiveUpdateLog
     End Function
     Private Function NewVersionAvailable(ByVal WebUpdateVersion As String) As Boolean
         NewVersionAvailable = False
-        Dim oldVirsion As String = ComponentVersion()
+        Dim InstalledVersion As String = ComponentVersion()
         ' The version is packed as major, a two-digit minor and a two-digit build. For example,
         ' 2.3.7 becomes 20307.
-        Dim currentVersion As Integer = Int(oldVirsion.Split(".")(0) & Right("00" & oldVirsion.Split(".")(1), 2) & Right("00" & oldVirsion.Split(".")(2), 2))
-        Dim webVersion As String = Int(WebUpdateVersion.Split(".")(0) & Right("00" & WebUpdateVersion.Split(".")(1), 2) & Right("00" & WebUpdateVersion.Split(".")(2), 2))
+        Dim currentVersion As Integer = Int(InstalledVersion.Split(".")(0) & Right("00" & InstalledVersion.Split(".")(1), 2) & Right("00" & InstalledVersion.Split(".")(2), 2))
+        Dim webVersion As Integer = Int(WebUpdateVersion.Split(".")(0) & Right("00" & WebUpdateVersion.Split(".")(1), 2) & Right("00" & WebUpdateVersion.Split(".")(2), 2))
         If currentVersion = webVersion Then
             NewVersionAvailable = False
         Else

@@ -50,7 +50,7 @@ Partial Class MainScreen
         Me.UpdateButton = New System.Windows.Forms.Button
         Me.TaskBarMenu = New System.Windows.Forms.ContextMenu
         Me.Mnu_Restore = New System.Windows.Forms.MenuItem
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem
+        Me.Mnu_RunOnStartup = New System.Windows.Forms.MenuItem
         Me.MenuItem4 = New System.Windows.Forms.MenuItem
         Me.Mnu_NextBackUp = New System.Windows.Forms.MenuItem
         Me.Mnu_Skip = New System.Windows.Forms.MenuItem
@@ -62,9 +62,9 @@ Partial Class MainScreen
         Me.MenuItem12 = New System.Windows.Forms.MenuItem
         Me.Mnu_Update = New System.Windows.Forms.MenuItem
         Me.RSSfeed = New System.Windows.Forms.MenuItem
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.Mnu_ReleaseNotes = New System.Windows.Forms.MenuItem
         Me.MenuItem6 = New System.Windows.Forms.MenuItem
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem
+        Me.Mnu_Help = New System.Windows.Forms.MenuItem
         Me.Mnu_About = New System.Windows.Forms.MenuItem
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.Mnu_Exit = New System.Windows.Forms.MenuItem
@@ -418,7 +418,7 @@ Partial Class MainScreen
         '
         'TaskBarMenu
         '
-        Me.TaskBarMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Mnu_Restore, Me.MenuItem3, Me.MenuItem4, Me.Mnu_NextBackUp, Me.Mnu_Skip, Me.MenuItem10, Me.Mnu_PauseRestart, Me.MenuItem12, Me.Mnu_Update, Me.RSSfeed, Me.MenuItem1, Me.MenuItem6, Me.MenuItem5, Me.Mnu_About, Me.MenuItem2, Me.Mnu_Exit})
+        Me.TaskBarMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Mnu_Restore, Me.Mnu_RunOnStartup, Me.MenuItem4, Me.Mnu_NextBackUp, Me.Mnu_Skip, Me.MenuItem10, Me.Mnu_PauseRestart, Me.MenuItem12, Me.Mnu_Update, Me.RSSfeed, Me.Mnu_ReleaseNotes, Me.MenuItem6, Me.Mnu_Help, Me.Mnu_About, Me.MenuItem2, Me.Mnu_Exit})
         '
         'Mnu_Restore
         '
@@ -426,10 +426,10 @@ Partial Class MainScreen
         Me.Mnu_Restore.Index = 0
         Me.Mnu_Restore.Text = "Restore Screen"
         '
-        'MenuItem3
+        'Mnu_RunOnStartup
         '
-        Me.MenuItem3.Index = 1
-        Me.MenuItem3.Text = "Run on Windows Startup"
+        Me.Mnu_RunOnStartup.Index = 1
+        Me.Mnu_RunOnStartup.Text = "Run on Windows Startup"
         '
         'MenuItem4
         '
@@ -487,20 +487,20 @@ Partial Class MainScreen
         Me.RSSfeed.Index = 9
         Me.RSSfeed.Text = "RSS feed and News"
         '
-        'MenuItem1
+        'Mnu_ReleaseNotes
         '
-        Me.MenuItem1.Index = 10
-        Me.MenuItem1.Text = "View Release Notes"
+        Me.Mnu_ReleaseNotes.Index = 10
+        Me.Mnu_ReleaseNotes.Text = "View Release Notes"
         '
         'MenuItem6
         '
         Me.MenuItem6.Index = 11
         Me.MenuItem6.Text = "-"
         '
-        'MenuItem5
+        'Mnu_Help
         '
-        Me.MenuItem5.Index = 12
-        Me.MenuItem5.Text = "Help"
+        Me.Mnu_Help.Index = 12
+        Me.Mnu_Help.Text = "Help"
         '
         'Mnu_About
         '
@@ -679,7 +679,7 @@ Partial Class MainScreen
     Friend WithEvents UpdateButton As System.Windows.Forms.Button
     Friend WithEvents TaskBarMenu As System.Windows.Forms.ContextMenu
     Friend WithEvents Mnu_Restore As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents Mnu_RunOnStartup As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
     Friend WithEvents Mnu_NextBackUp As System.Windows.Forms.MenuItem
     Friend WithEvents Mnu_Skip As System.Windows.Forms.MenuItem
@@ -691,7 +691,7 @@ Partial Class MainScreen
     Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
     Friend WithEvents Mnu_Update As System.Windows.Forms.MenuItem
     Friend WithEvents RSSfeed As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents Mnu_ReleaseNotes As System.Windows.Forms.MenuItem
     Friend WithEvents Mnu_About As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
     Friend WithEvents Mnu_Exit As System.Windows.Forms.MenuItem
@@ -707,6 +707,6 @@ Partial Class MainScreen
     Friend WithEvents RefreshHDinfo As System.Windows.Forms.Button
     Friend WithEvents Waiting As System.Windows.Forms.PictureBox
     Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents Mnu_Help As System.Windows.Forms.MenuItem
 
 End Class

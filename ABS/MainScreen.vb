@@ -116,7 +116,6 @@ Public Class MainScreen
                     SafetyWndProcWorkAllowed = True
                     mDeleg = New FriendlyGetDriveSerial(AddressOf GetDriveSerial)
                     Dim myCallBack As New AsyncCallback(AddressOf FriendlyGetDriveSerialCallback)
-                    mDeleg.Clone()
                     ' The WMI walk can take seconds, so it runs through BeginInvoke on a pool
                     ' thread and the message loop keeps running.
                     mDeleg.BeginInvoke(myCallBack, New Object())
@@ -165,8 +164,8 @@ Public Class MainScreen
     ''' are swallowed.
     ''' </summary>
     Private Function GetDriveSerial() As String
-        Dim ModelNumber As String = ""
-        Dim PnPDeviceID As String = ""
+        Dim DriveSerial As String = ""
+        Dim DriveModel As String = ""
         Dim DriveType As String = ""
         If SafetyWndProcWorkAllowed Then
             SafetyWndProcWorkAllowed = False
@@ -186,15 +185,13 @@ Public Class MainScreen
                                         ' second-to-last token is kept as the identifier. IDE
                                         ' disks use SerialNumber instead; other interface types
                                         ' leave it empty.
-                                        Dim PnPnDiskID() As String = Win32Disk.Item("PnPDeviceID").Split("\&".ToCharArray)
-                                        ModelNumber = PnPnDiskID(PnPnDiskID.Length - 2)
+                                        Dim PnPDeviceIDParts() As String = Win32Disk.Item("PnPDeviceID").Split("\&".ToCharArray)
+                                        DriveSerial = PnPDeviceIDParts(PnPDeviceIDParts.Length - 2)
                                     Case "IDE"
-                                        ModelNumber = Win32Disk.Item("SerialNumber")
+                                        DriveSerial = Win32Disk.Item("SerialNumber")
                                 End Select
-                                ' This variable carries the disk model string, which becomes the
-                                ' second field of the result.
-                                PnPDeviceID = Win32Disk.Item("Model")
-                                Return ModelNumber & "|" & PnPDeviceID & "|" & DriveType
+                                DriveModel = Win32Disk.Item("Model")
+                                Return DriveSerial & "|" & DriveModel & "|" & DriveType
                             End If
 
                         Next
@@ -204,7 +201,7 @@ Public Class MainScreen
 
             End Try
         End If
-        Return ModelNumber & "|" & PnPDeviceID & "|" & DriveType
+        Return DriveSerial & "|" & DriveModel & "|" & DriveType
     End Function
 
     ''' <summary>
@@ -333,18 +330,18 @@ Public Class MainScreen
     ''' </summary>
     Public Sub UpdateScheduleLog()
         Dim ScheduleContent As String = ""
-        Dim stuffHolder As String = ""
+        Dim ProfileEntry As String = ""
 
         For Each Profile As BackupProfileExposed In _BackupProfiles.GetAllProfiles
             If (Profile._ProfileEnabled And Profile._ProfileOK) Then
-                stuffHolder = getDivisorLine("")
-                stuffHolder &= Profile._ProfileName & "       Ƹ̴Ӂ̴Ʒ zz z" & vbCrLf
-                stuffHolder &= vbCrLf
-                stuffHolder &= Profile._Schedule.ScheduleFormatted & vbCrLf
-                stuffHolder &= vbCrLf
+                ProfileEntry = getDivisorLine("")
+                ProfileEntry &= Profile._ProfileName & "       Ƹ̴Ӂ̴Ʒ zz z" & vbCrLf
+                ProfileEntry &= vbCrLf
+                ProfileEntry &= Profile._Schedule.ScheduleFormatted & vbCrLf
+                ProfileEntry &= vbCrLf
             End If
-            ScheduleContent &= stuffHolder
-            stuffHolder = ""
+            ScheduleContent &= ProfileEntry
+            ProfileEntry = ""
         Next
 
         ScheduleLog.SelectionLength = 0
@@ -361,13 +358,13 @@ Public Class MainScreen
         Dim stuff As String = ""
         ' Template of 406 characters (two end marks, two runs of 200 bars and a 4-character
         ' centre), wider than any box, so MeasureString reports how many fit on one line.
-        Dim temp = "回" & stuff.PadLeft(200, "▬"c) & "๑۩۩๑" & stuff.PadLeft(200, "▬"c) & "回"
+        Dim Template = "回" & stuff.PadLeft(200, "▬"c) & "๑۩۩๑" & stuff.PadLeft(200, "▬"c) & "回"
         Using g As Graphics = ScheduleLog.CreateGraphics()
             sf = New StringFormat(StringFormatFlags.NoWrap)
             sf.LineAlignment = StringAlignment.Center
             sf.Alignment = StringAlignment.Near
             sf.Trimming = StringTrimming.EllipsisCharacter
-            cSize = g.MeasureString(temp, x, r.Size, sf, charsFitted, linesFilled)
+            cSize = g.MeasureString(Template, x, r.Size, sf, charsFitted, linesFilled)
         End Using
         ' Scales the fitted count by measured width over box width, then halves it, one half for
         ' each side of the centre mark. Example: 120 chars fitted, 420 px measured, 430 px box
@@ -582,9 +579,9 @@ Public Class MainScreen
         Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
         ' A missing Run value reads as Nothing, leaving the startup item unchecked.
         If key.GetValue("AutomaticBackup") = Nothing Then
-            MenuItem3.Checked = False
+            Mnu_RunOnStartup.Checked = False
         Else
-            MenuItem3.Checked = True
+            Mnu_RunOnStartup.Checked = True
         End If
         key.Close()
         _WatchDogTime.StartTimer()
@@ -620,28 +617,28 @@ Public Class MainScreen
     <STAThread()> _
     Public Shared Sub Main()
         Dim ReturnMsgBox As MsgBoxResult = MsgBoxResult.Cancel
-        Dim DisplayDupProcessWarnig As Boolean = False
+        Dim DisplayDupProcessWarning As Boolean = False
         Dim RunApplication As Boolean = False
 
         ' The count includes this process when the executable is named AutomaticBackup, so one
         ' match is normally this instance itself.
         Select Case System.Diagnostics.Process.GetProcessesByName("AutomaticBackup").Length
             Case 0
-                DisplayDupProcessWarnig = False
+                DisplayDupProcessWarning = False
             Case 1
                 Dim CheckDate As DateTime = System.Diagnostics.Process.GetProcessesByName("AutomaticBackup")(0).StartTime
                 ' More than 5 seconds between now and the single match's start time means the
                 ' match is an older, separate instance, not this freshly started one.
                 If Math.Abs(DateDiff(DateInterval.Second, Now, CheckDate)) > 5 Then
-                    DisplayDupProcessWarnig = True
+                    DisplayDupProcessWarning = True
                 Else
-                    DisplayDupProcessWarnig = False
+                    DisplayDupProcessWarning = False
                 End If
             Case Else
-                DisplayDupProcessWarnig = True
+                DisplayDupProcessWarning = True
         End Select
 
-        If DisplayDupProcessWarnig Then
+        If DisplayDupProcessWarning Then
 
             ReturnMsgBox = MsgBox("There is another instance of Automatic Backup running in the background. Do you want to proceed?", _
                                   MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "Multiple Instances detected")
@@ -657,7 +654,6 @@ Public Class MainScreen
 
         If RunApplication Then
             Try
-                Dim Form As New MainScreen
                 Application.EnableVisualStyles()
                 Application.Run(My.Forms.MainScreen)
                 Application.Exit()
@@ -855,17 +851,17 @@ Public Class MainScreen
             LogFileDetailLevel.Left = 186
             ' Anchoring to the bottom only while maximized lets the expanded log grow with the
             ' form while the collapsed title bar keeps its height.
-            BoxLogFile.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+            BoxLogFile.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
             ' Leaves 34 px: the list starts 30 px into the box, plus a 4 px bottom margin.
             Log1.Height = BoxLogFile.Height - 34
         Else
             LogFileDetailLevel.Left = 158
-            BoxLogFile.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+            BoxLogFile.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
         End If
     End Sub
 
 
-    Private Sub AcknoledgeWarnings(ByVal ItemClicked As CustomGroupBox.TitleControl) Handles BoxLogFile.TitleClicked
+    Private Sub AcknowledgeWarnings(ByVal ItemClicked As CustomGroupBox.TitleControl) Handles BoxLogFile.TitleClicked
         Dim response As MsgBoxResult
         If ItemClicked = CustomGroupBox.TitleControl.GroupBadge Then
             If ScreenMode = MainScreenMode.Resting Then Exit Sub
@@ -877,9 +873,9 @@ Public Class MainScreen
         End If
     End Sub
 
-    Private Sub BackupBadgeIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackupIcon.Click
+    Private Sub BackupIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackupIcon.Click
 
-        Call AcknoledgeWarnings(CustomGroupBox.TitleControl.GroupBadge)
+        Call AcknowledgeWarnings(CustomGroupBox.TitleControl.GroupBadge)
 
     End Sub
 
@@ -1039,14 +1035,14 @@ Public Class MainScreen
         ' format afterwards.
         _CurrentDateFormat = _BackupProfiles.GetProfile(ProfileToRun)._NonUIsupported.LogDateFormat
 
-        Backup = New Exposed(_BackupProfiles.GetProfile(ProfileToRun.ToString()))
+        Backup = New Exposed(_BackupProfiles.GetProfile(ProfileToRun))
         AddHandler Backup.AnalyzingFileStructure, AddressOf Analyzing
         Application.DoEvents()
         ActiveRunningProfile = ProfileToRun
         ' The profile's own detail level applies during the run, and the previous level is
         ' restored at the end. A value outside the scrollbar's 1–6 range throws when assigned.
         Dim logLevelHold As Byte = CByte(LogFileDetailLevel.Value)
-        LogFileDetailLevel.Value = Convert.ToByte(_BackupProfiles.GetProfile(ProfileToRun.ToString())._NonUIsupported.LogDetailLevel)
+        LogFileDetailLevel.Value = Convert.ToByte(_BackupProfiles.GetProfile(ProfileToRun)._NonUIsupported.LogDetailLevel)
         ' ReSyncWork is True only while a USB plug-in is being handled, and then selects a resync
         ' of source and destination instead of a normal backup.
         If ReSyncWork Then
@@ -1115,7 +1111,7 @@ Public Class MainScreen
         ScreenMode = MainScreenMode.Resting
         ComputeEnableRunButton()
     End Sub
-    Private Sub EditToolStripMenuItem_Click(ByVal ProfileName As String) Handles BackupTreeView.ProfileToEdit
+    Private Sub EditProfile(ByVal ProfileName As String) Handles BackupTreeView.ProfileToEdit
         Dim EditBackupProfile As New ProfileConfiguration
         EditBackupProfile.loadProfile(ProfileName)
         EditBackupProfile.Left = Me.Left + 140 + (30 * OpenedScreenWindows)
@@ -1223,14 +1219,14 @@ Public Class MainScreen
     End Sub
 
     Private Sub ShowRestoreUI(ByVal ProfileName As String)
-        Dim DestinationFolderForScheck = _BackupProfiles.GetProfile(ProfileName)._DestinationFolder
-        Dim SourceFolderForScheck = _BackupProfiles.GetProfile(ProfileName)._SourceFolder
+        Dim DestinationFolderToCheck = _BackupProfiles.GetProfile(ProfileName)._DestinationFolder
+        Dim SourceFolderToCheck = _BackupProfiles.GetProfile(ProfileName)._SourceFolder
         Try
             ' Same path rule as ProcessActiveSync. If this throws, the check is skipped and the
             ' restore window is still attempted. An FTP backup is on its server, where the
             ' restore window looks for it.
-            DestinationFolderForScheck = DestinationFolderForScheck & SourceFolderForScheck.Substring(SourceFolderForScheck.LastIndexOfAny("\/".ToCharArray))
-            If Directory.Exists(DestinationFolderForScheck) = False And _BackupProfiles.GetProfile(ProfileName)._Schedule.TypeOfBackup <> BackUpType.FTP Then
+            DestinationFolderToCheck = DestinationFolderToCheck & SourceFolderToCheck.Substring(SourceFolderToCheck.LastIndexOfAny("\/".ToCharArray))
+            If Directory.Exists(DestinationFolderToCheck) = False And _BackupProfiles.GetProfile(ProfileName)._Schedule.TypeOfBackup <> BackUpType.FTP Then
                 Me.Cursor = Cursors.Default
                 LogIt("Destination folder does not exist. Check Profile configuration" & ProfileName, LogType.Warning)
                 MsgBox("Destination folder does not exist. Check Profile configuration" & ProfileName, MsgBoxStyle.Exclamation, "Restore Error")
@@ -1257,17 +1253,16 @@ Public Class MainScreen
         End Try
         Me.Cursor = Cursors.Default
     End Sub
-    Private Sub HandleOKButtonPressed(ByVal tmRestoreArray As ArrayList) Handles Restore.OKButtonPressed
+    Private Sub HandleOKButtonPressed(ByVal RestoreList As ArrayList) Handles Restore.OKButtonPressed
         ShowMovingSign2("Profile : " & ActiveRunningProfile & vbCrLf & "Copying Files to Source Folder", "Restoring Backup", 5500)
         ScreenMode = MainScreenMode.Working
         LogIt("Restore operation initiated, Profile: " & Restore.LoadedProfile, LogType.Information)
-        Dim RealSourceFolder As ArrayList = tmRestoreArray
         ' Read before Dispose, since Restore is cleared next.
         Dim ProfileToRestore As String = Restore.LoadedProfile
         Restore.Dispose()
         Restore = Nothing
         Backup = New Exposed(_BackupProfiles.GetProfile(ProfileToRestore))
-        Backup.RestoreIncrementalBackup(RealSourceFolder)
+        Backup.RestoreIncrementalBackup(RestoreList)
         ScreenMode = MainScreenMode.PrepareToRest
         ScreenMode = MainScreenMode.Resting
 
@@ -1279,15 +1274,15 @@ Public Class MainScreen
         ScreenMode = MainScreenMode.Resting
     End Sub
 #Region "Run on Windows Startup"
-    Private Sub _TaskBarNotify_BalloonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Mnu_Restore.Click, _TaskBarNotify.Click, _TaskBarNotify.DoubleClick
+    Private Sub Mnu_Restore_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Mnu_Restore.Click, _TaskBarNotify.Click, _TaskBarNotify.DoubleClick
         Me.Visible = True
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-        MenuItem3.Checked = Not MenuItem3.Checked
+    Private Sub Mnu_RunOnStartup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_RunOnStartup.Click
+        Mnu_RunOnStartup.Checked = Not Mnu_RunOnStartup.Checked
         ' CreateSubKey opens the existing Run key writable, or creates it.
         Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
-        If MenuItem3.Checked Then
+        If Mnu_RunOnStartup.Checked Then
             key.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             key.SetValue("AutomaticBackup", Application.ExecutablePath)
             LogIt("Automatic Backup has been set to start automatically when windows STARTS", LogType.Information)
@@ -1366,7 +1361,7 @@ Public Class MainScreen
         childFormLoader.Show()
         LogIt(GetNowTime() & " Screen is constructed. The information may delayed based on internet speed", LogType.Information)
     End Sub
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub Mnu_ReleaseNotes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_ReleaseNotes.Click
         Try
             ProfilesManagement.Desktop.Open(Application.StartupPath & "\ReleaseNotes.txt")
         Catch ex As Exception
@@ -1377,7 +1372,7 @@ Public Class MainScreen
     Private Sub Mnu_About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_About.Click
         ProfilesManagement.Desktop.Open(_MainScreenConf.InternetWebSite)
     End Sub
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+    Private Sub Mnu_Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Help.Click
         ProfilesManagement.Desktop.Open(_MainScreenConf.InternetHelp)
     End Sub
 

@@ -27,7 +27,7 @@ Partial Class ProfileConfiguration
         Me.Cancel = New System.Windows.Forms.Button
         Me.Run = New System.Windows.Forms.Button
         Me.Button2 = New System.Windows.Forms.Button
-        Me.ConfigurationUI1 = New ConfigurationUI.ConfigurationUI
+        Me.ConfigurationScreen = New ConfigurationUI.ConfigurationUI
         Me.SuspendLayout()
         '
         'Save
@@ -66,13 +66,13 @@ Partial Class ProfileConfiguration
         Me.Button2.Text = "Cancel"
         Me.Button2.UseVisualStyleBackColor = True
         '
-        'ConfigurationUI1
+        'ConfigurationScreen
         '
-        Me.ConfigurationUI1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.ConfigurationUI1.Location = New System.Drawing.Point(0, 0)
-        Me.ConfigurationUI1.Name = "ConfigurationUI1"
-        Me.ConfigurationUI1.Size = New System.Drawing.Size(663, 311)
-        Me.ConfigurationUI1.TabIndex = 0
+        Me.ConfigurationScreen.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.ConfigurationScreen.Location = New System.Drawing.Point(0, 0)
+        Me.ConfigurationScreen.Name = "ConfigurationScreen"
+        Me.ConfigurationScreen.Size = New System.Drawing.Size(663, 311)
+        Me.ConfigurationScreen.TabIndex = 0
         '
         'ProfileConfiguration
         '
@@ -82,7 +82,7 @@ Partial Class ProfileConfiguration
         Me.Controls.Add(Me.Run)
         Me.Controls.Add(Me.Cancel)
         Me.Controls.Add(Me.Save)
-        Me.Controls.Add(Me.ConfigurationUI1)
+        Me.Controls.Add(Me.ConfigurationScreen)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -92,7 +92,7 @@ Partial Class ProfileConfiguration
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents ConfigurationUI1 As ConfigurationUI.ConfigurationUI
+    Friend WithEvents ConfigurationScreen As ConfigurationUI.ConfigurationUI
     Friend WithEvents Save As System.Windows.Forms.Button
     Friend WithEvents Cancel As System.Windows.Forms.Button
     Friend WithEvents Run As System.Windows.Forms.Button

@@ -6,7 +6,7 @@ Public Class ProfileConfiguration
     Public Event SavedConfiguration(ByVal ProfileName As String)
 
     Private Sub Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Save.Click
-        Dim SaveProfile As Profiles.BackupProfileExposed = ConfigurationUI1.ShowGetFullProfile
+        Dim SaveProfile As Profiles.BackupProfileExposed = ConfigurationScreen.ShowGetFullProfile
         AddHandler SaveProfile.BackupEventAlert, AddressOf ProfileEventHandler
 
         ' A failed save leaves the window open with its edits, so the user can retry.
@@ -32,19 +32,19 @@ Public Class ProfileConfiguration
 
 
     Public Sub loadProfile(ByVal Profile As String)
-        ConfigurationUI1.LoadProfileFromName = Profile.ToString
-        ConfigurationUI1.title = "Profile: " & Profile.ToString
+        ConfigurationScreen.LoadProfileFromName = Profile
+        ConfigurationScreen.title = "Profile: " & Profile
         Me.Text = Profile & "       | Profile Configuration: "
     End Sub
 
 
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
-        ' Raised before Dispose so the profile name can still be read from ConfigurationUI1.
-        RaiseEvent CloseConfiguration(ConfigurationUI1.ShowGetFullProfile._ProfileName & ": Confirguration was Canceled")
+        ' Raised before Dispose so the profile name can still be read from ConfigurationScreen.
+        RaiseEvent CloseConfiguration(ConfigurationScreen.ShowGetFullProfile._ProfileName & ": Confirguration was Canceled")
         Me.Dispose()
     End Sub
 
     Private Sub ProfileConfiguration_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        RaiseEvent CloseConfiguration(ConfigurationUI1.ShowGetFullProfile._ProfileName & ": Configuration Closed NOT saved")
+        RaiseEvent CloseConfiguration(ConfigurationScreen.ShowGetFullProfile._ProfileName & ": Configuration Closed NOT saved")
     End Sub
 End Class

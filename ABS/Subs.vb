@@ -69,7 +69,7 @@ Module Subs
             FileOpen(fnum, LogPath, OpenMode.Output, OpenAccess.Write)
             ' Each item must be a String.
             For Each lineofLog As String In FullLog
-                PrintLine(fnum, lineofLog.ToString)
+                PrintLine(fnum, lineofLog)
             Next
             FileClose(fnum)
         Catch ex As Exception

@@ -4,34 +4,34 @@ Imports Profiles = ProfilesManagement.Profiles
 Imports System.Windows.Forms
 
 Public Class Timer
-    WithEvents WhatchDogTime As System.Windows.Forms.Timer
+    WithEvents WatchDogTime As System.Windows.Forms.Timer
     Public Event BackupTimesUp(ByVal ProfileName As String)
     Public Event BackupEventAlert(ByVal Message As String, ByVal ErrorType As Enumerations.LogType)
     Public Event MinuteTimerUp()
     Public Sub New()
-        Me.WhatchDogTime = New System.Windows.Forms.Timer
-        Me.WhatchDogTime.Enabled = True
-        Me.WhatchDogTime.Stop()
+        Me.WatchDogTime = New System.Windows.Forms.Timer
+        Me.WatchDogTime.Enabled = True
+        Me.WatchDogTime.Stop()
     End Sub
     Public Property Interval() As Integer
         Get
-            Return WhatchDogTime.Interval
+            Return WatchDogTime.Interval
         End Get
         Set(ByVal value As Integer)
-            Me.WhatchDogTime.Interval = value
+            Me.WatchDogTime.Interval = value
         End Set
     End Property
     Public Sub StartTimer()
         ' Aims for second 1 of the next minute: at 12:00:20 the interval is 61000 - 20000 = 41000
         ' ms. Now.Second is 0 to 59, so the interval stays between 2000 and 61000 ms.
-        WhatchDogTime.Interval = 61000 - (Now.Second * 1000)
-        Me.WhatchDogTime.Start()
+        WatchDogTime.Interval = 61000 - (Now.Second * 1000)
+        Me.WatchDogTime.Start()
     End Sub
     Public Sub StopTimer()
-        Me.WhatchDogTime.Stop()
+        Me.WatchDogTime.Stop()
     End Sub
 
-    Private Sub WhatchDogTime_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles WhatchDogTime.Tick
+    Private Sub WatchDogTime_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles WatchDogTime.Tick
         Dim Backup As Profiles.BackupProfileExposed
         If Now.Second >= 1800 Then
             Exit Sub
@@ -54,7 +54,7 @@ Public Class Timer
         End If
         RaiseEvent MinuteTimerUp()
         ' Recomputed on every tick so time spent in handlers does not pile up as drift.
-        WhatchDogTime.Interval = 61000 - (Now.Second * 1000)
+        WatchDogTime.Interval = 61000 - (Now.Second * 1000)
         Application.DoEvents()
     End Sub
 End Class

@@ -11,7 +11,7 @@ Public Class ConfigurationUITests
         Window = New ABS.ProfileConfiguration
         If Profile <> "" Then Window.loadProfile(Profile)
         Window.Show()
-        Return Find(Of ConfigurationUI.ConfigurationUI)(Window, "ConfigurationUI1")
+        Return Find(Of ConfigurationUI.ConfigurationUI)(Window, "ConfigurationScreen")
     End Function
 
     Private Shared Sub Type(ByVal Screen As Control, ByVal Box As String, ByVal Text As String)

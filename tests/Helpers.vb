@@ -109,7 +109,7 @@ Public Module Helpers
             AddHandler Starter.Tick,
                 Sub()
                     Dim Program As ABS.MainScreen = Application.OpenForms.OfType(Of ABS.MainScreen).FirstOrDefault(Function(f) f.Visible)
-                    If Program Is Nothing OrElse Not Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled Then
+                    If Program Is Nothing OrElse Not Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WatchDogTime").Enabled Then
                         If Now < Deadline Then Return
                         ' A start that stops half way never starts the minute timer.
                         Starter.Stop()
@@ -176,7 +176,7 @@ Public Module Helpers
     ''' One tick of the program's minute timer.
     ''' </summary>
     Public Sub Tick(ByVal Program As ABS.MainScreen)
-        Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime_Tick", Nothing, EventArgs.Empty)
+        Invoke(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WatchDogTime_Tick", Nothing, EventArgs.Empty)
     End Sub
 
     ''' <summary>

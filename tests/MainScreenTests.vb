@@ -33,7 +33,7 @@ Public Class MainScreenTests
                        Assert.Equal({"[Update]", "[www]", "[General]", "[Backup]"}, Settings.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("[")))
                        Assert.Equal("listed.bak", Tree(Program).Nodes(0).Nodes("Active").Nodes(0).Text)
                        Assert.StartsWith("Daily @3:00 AM", Find(Of TextBox)(Program, "ScheduleLog").Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(2))
-                       Assert.True(Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime").Enabled)
+                       Assert.True(Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WatchDogTime").Enabled)
                        Assert.True(Member(Of ABS.TaskBarIcon)(Program, "_TaskBarNotify").Visible)
                        Program.Close()
                        Assert.False(Program.Visible)
@@ -424,14 +424,14 @@ Public Class MainScreenTests
 
                        ' Read afresh after each click, as the program closes its key.
                        Dim Run As Func(Of Microsoft.Win32.RegistryKey) = Function() Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
-                       Dim StartWithSystem As MenuItem = Member(Of MenuItem)(Program, "MenuItem3")
+                       Dim StartWithSystem As MenuItem = Member(Of MenuItem)(Program, "Mnu_RunOnStartup")
                        If StartWithSystem.Checked Then StartWithSystem.PerformClick()
                        StartWithSystem.PerformClick()
                        Assert.Equal(Application.ExecutablePath, Run().GetValue("AutomaticBackup"))
                        StartWithSystem.PerformClick()
                        Assert.Null(Run().GetValue("AutomaticBackup"))
 
-                       Dim Clock As Timer = Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WhatchDogTime")
+                       Dim Clock As Timer = Member(Of Timer)(Member(Of ABS.Timer)(Program, "_WatchDogTime"), "WatchDogTime")
                        ClickMenu(Program, "Mnu_PauseRestart")
                        Assert.False(Clock.Enabled)
                        Assert.False(Program.Visible)

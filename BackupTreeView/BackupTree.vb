@@ -57,14 +57,14 @@ Public Class BackupTree
         BTree.Nodes.Clear()
 
         BTree.Text = "Profiles"
-        BTree.ImageIndex = 0
-        ' The third argument is the image index into the TreeView's ImageList. Log children use 4
-        ' for .scn, 5 for .log and 20 for .del in every view.
-        BTree.Nodes.Add("Active", "Active Profiles", 1)
+        BTree.ImageIndex = Enumerations.ProfileIcons.Profiles
+        ' The third argument is the image index into the TreeView's ImageList. Log children use
+        ' Scann for .scn, LogFile for .log and Deleted for .del in every view.
+        BTree.Nodes.Add("Active", "Active Profiles", Enumerations.ProfileIcons.Active)
         BTree.Nodes("Active").ToolTipText = "All Profiles that are healthy to be executed and " & vbNewLine & _
         "there is no information missing"
 
-        BTree.Nodes.Add("Dormant", "Dormant Profiles", 2)
+        BTree.Nodes.Add("Dormant", "Dormant Profiles", Enumerations.ProfileIcons.NotActive)
         BTree.Nodes("Dormant").ToolTipText = "This profiles will not be executed on their respective target times" & vbNewLine & _
         "you can activate changing the Enable/Disable status"
 
@@ -85,7 +85,7 @@ Public Class BackupTree
                     ' appears. It therefore comes after Active and Dormant, and it is missing when
                     ' every profile is fine.
                     If BTree.Nodes.ContainsKey("Broken") = False Then
-                        BTree.Nodes.Add("Broken", "Broken Profiles", 3)
+                        BTree.Nodes.Add("Broken", "Broken Profiles", Enumerations.ProfileIcons.Broken)
                         BTree.Nodes("Broken").ToolTipText = "This profiles are not monitored for execution, as some information" & vbNewLine & "is missing or the file .BAK is damaged or cannot be read."
                     End If
                 End If
@@ -101,18 +101,18 @@ Public Class BackupTree
             ' CheckFileExist returns "" when the file is absent. Otherwise its result is used as
             ' both key and label, so the keyed lookup on the next line finds the child just added.
             If Subs.CheckFileExist(Profiles._ProfileName, ".scn") <> "" Then
-                BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), 4)
+                BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Enumerations.ProfileIcons.Scann)
                 BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".scn")).ToolTipText = "Last Backup scan logfile"
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".log") <> "" Then
-                BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), 5)
+                BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), Enumerations.ProfileIcons.LogFile)
                 BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".log")).ToolTipText = "Last Backup activities logfile"
 
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".del") <> "" Then
-                BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), 20)
+                BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), Enumerations.ProfileIcons.Deleted)
                 BTree.Nodes(_ParentDir).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".del")).ToolTipText = "Last Backup deleted itmes logfile"
 
             End If
@@ -124,18 +124,18 @@ Public Class BackupTree
         BTree.Nodes.Clear()
 
         BTree.Text = "Profiles"
-        BTree.ImageIndex = 0
-        BTree.Nodes.Add("Daily", "Daily Profiles", 8)
+        BTree.ImageIndex = Enumerations.ProfileIcons.Profiles
+        BTree.Nodes.Add("Daily", "Daily Profiles", Enumerations.ProfileIcons.YearMonthDay)
         BTree.Nodes("Daily").ToolTipText = "Daily Profiles if active will be executed everyday" & vbNewLine & "At the designated time"
 
 
-        BTree.Nodes.Add("Weekly", "Weekly Profiles", 8)
+        BTree.Nodes.Add("Weekly", "Weekly Profiles", Enumerations.ProfileIcons.YearMonthDay)
         BTree.Nodes("Weekly").ToolTipText = "Weekly Profiles if active will be executed every week at the designated day" & vbNewLine & "on the designated time"
 
-        BTree.Nodes.Add("Monthly", "Monthly Profiles", 8)
+        BTree.Nodes.Add("Monthly", "Monthly Profiles", Enumerations.ProfileIcons.YearMonthDay)
         BTree.Nodes("Monthly").ToolTipText = "Montly Profiles if active will be executed every Month" & vbNewLine & "at the designated day, on the designated time"
 
-        BTree.Nodes.Add("Yearly", "Yearly Profiles", 8)
+        BTree.Nodes.Add("Yearly", "Yearly Profiles", Enumerations.ProfileIcons.YearMonthDay)
         BTree.Nodes("Yearly").ToolTipText = "Yearly Profiles if active will be executed every year" & vbNewLine & "on the target month, at the designated day, on the designated time"
 
 
@@ -165,18 +165,18 @@ Public Class BackupTree
 
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".scn") <> "" Then
-                BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), 4)
+                BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Enumerations.ProfileIcons.Scann)
                 BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".scn")).ToolTipText = "Last Backup scan logfile"
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".log") <> "" Then
-                BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), 5)
+                BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), Enumerations.ProfileIcons.LogFile)
                 BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".log")).ToolTipText = "Last Backup activities logfile"
 
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".del") <> "" Then
-                BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), 20)
+                BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), Enumerations.ProfileIcons.Deleted)
                 BTree.Nodes(_Parent).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".del")).ToolTipText = "Last Backup deleted logfile"
 
             End If
@@ -187,11 +187,11 @@ Public Class BackupTree
         BTree.Nodes.Clear()
 
         BTree.Text = "Profiles"
-        BTree.ImageIndex = 0
-        BTree.Nodes.Add("Live", "Live-Sync Profiles", 7)
+        BTree.ImageIndex = Enumerations.ProfileIcons.Profiles
+        BTree.Nodes.Add("Live", "Live-Sync Profiles", Enumerations.ProfileIcons.LiveProfile)
         BTree.Nodes("Live").ToolTipText = "These profiles do not depend on schedule, but rather in actions" & vbNewLine & "When a file is created at the target, then ABS will copy real time to destination"
 
-        BTree.Nodes.Add("Schedule", "Scheduled Profiles", 6)
+        BTree.Nodes.Add("Schedule", "Scheduled Profiles", Enumerations.ProfileIcons.TimedProfile)
         BTree.Nodes("Schedule").ToolTipText = "The backup is only executed at the schedule target date and time" & vbNewLine & "This is more like an offline backup"
 
         Dim _Schedule As String = ""
@@ -210,18 +210,18 @@ Public Class BackupTree
             BTree.Nodes(_Schedule).Nodes.Add(Profiles._ProfileName.ToString, Profiles._ProfileName.ToString, GetNodeIcon(Profiles))
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".scn") <> "" Then
-                BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), 4)
+                BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Enumerations.ProfileIcons.Scann)
                 BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".scn")).ToolTipText = "Last Backup scan logfile"
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".log") <> "" Then
-                BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), 5)
+                BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), Enumerations.ProfileIcons.LogFile)
                 BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".log")).ToolTipText = "Last Backup activities logfile"
 
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".del") <> "" Then
-                BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), 20)
+                BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), Enumerations.ProfileIcons.Deleted)
                 BTree.Nodes(_Schedule).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".del")).ToolTipText = "Last Backup deleted itmes logfile"
 
             End If
@@ -233,12 +233,12 @@ Public Class BackupTree
         BTree.Nodes.Clear()
 
         BTree.Text = "Profiles"
-        BTree.ImageIndex = 0
-        BTree.Nodes.Add("Encripted", "Encripted Profiles", 9)
+        BTree.ImageIndex = Enumerations.ProfileIcons.Profiles
+        BTree.Nodes.Add("Encripted", "Encripted Profiles", Enumerations.ProfileIcons.Encripted)
         BTree.Nodes("Encripted").ToolTipText = "The backup will encript the files and write them to the destination" & vbNewLine & "REMEMBER if password is lost data cannot be recovered"
 
         ' This group shares image index 0 with the root node.
-        BTree.Nodes.Add("NotEncripted", "Not Encripted Profiles", 0)
+        BTree.Nodes.Add("NotEncripted", "Not Encripted Profiles", Enumerations.ProfileIcons.Profiles)
         BTree.Nodes("NotEncripted").ToolTipText = "Data is copy from Source to Destination and files can be copy or accessed" & vbNewLine & "delete or retrieved by anyone who has access to that folder"
 
         Dim Encripted As String = ""
@@ -254,19 +254,19 @@ Public Class BackupTree
             BTree.Nodes(Encripted).Nodes.Add(Profiles._ProfileName.ToString, Profiles._ProfileName.ToString, GetNodeIcon(Profiles))
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".scn") <> "" Then
-                BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), 4)
+                BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Subs.CheckFileExist(Profiles._ProfileName, ".scn"), Enumerations.ProfileIcons.Scann)
                 BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".scn")).ToolTipText = "Last Backup scan logfile"
 
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".log") <> "" Then
-                BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), 5)
+                BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".log"), Subs.CheckFileExist(Profiles._ProfileName, ".log"), Enumerations.ProfileIcons.LogFile)
                 BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".log")).ToolTipText = "Last Backup scan activities logfile"
 
             End If
 
             If Subs.CheckFileExist(Profiles._ProfileName, ".del") <> "" Then
-                BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), 20)
+                BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes.Add(Subs.CheckFileExist(Profiles._ProfileName, ".del"), Subs.CheckFileExist(Profiles._ProfileName, ".del"), Enumerations.ProfileIcons.Deleted)
                 BTree.Nodes(Encripted).Nodes(Profiles._ProfileName.ToString).Nodes(Subs.CheckFileExist(Profiles._ProfileName, ".del")).ToolTipText = "Last Backup scan deleted itmes logfile"
 
             End If

@@ -33,7 +33,7 @@ Public Class BackupTreeView
     Public Sub New()
         InitializeComponent()
         Me.BackupTree.Dock = DockStyle.Fill
-        Me.BackupTree.SelectedImageIndex = 0
+        Me.BackupTree.SelectedImageIndex = ProfilesManagement.Enumerations.ProfileIcons.Profiles
         Me.BackupTree.SelectedImageKey = Nothing
         Me.BackupTree.ShowNodeToolTips = True
     End Sub
@@ -44,22 +44,22 @@ Public Class BackupTreeView
         Dim tree As New BackupTree
         Me.BackupTree.Nodes.Add(tree.getTreeEnableDisable)
         Me.BackupTree.ExpandAll()
-        ' These indexes follow the key order set in the designer's image list (13 is
-        ' hand_point.png, 21 is restore.png). Reordering that list changes the icons.
-        Me.RunToolStripMenuItem.Image = Me.BackupTreeIcons.Images(13)
-        Me.EditToolStripMenuItem.Image = Me.BackupTreeIcons.Images(14)
-        Me.EnableDisableToolStripMenuItem.Image = Me.BackupTreeIcons.Images(15)
-        Me.RenameToolStripMenuItem.Image = Me.BackupTreeIcons.Images(17)
-        Me.ProfileHealthToolStripMenuItem.Image = Me.BackupTreeIcons.Images(18)
-        Me.RestoreBackupToolStripMenuItem.Image = Me.BackupTreeIcons.Images(21)
+        ' ProfileIcons follow the key order set in the designer's image list (RunProfile is
+        ' hand_point.png, Restore is restore.png). Reordering that list changes the icons.
+        Me.RunToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.RunProfile)
+        Me.EditToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.EditProfile)
+        Me.EnableDisableToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.EnableProfile)
+        Me.RenameToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.RenameProfile)
+        Me.ProfileHealthToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.HealthProfile)
+        Me.RestoreBackupToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Restore)
 
-        Me.AddNewProfileToolStripMenuItem.Image = Me.BackupTreeIcons.Images(13)
-        Me.SortByEncryptionToolStripMenuItem.Image = Me.BackupTreeIcons.Images(1)
-        Me.SortByFrequencyToolStripMenuItem.Image = Me.BackupTreeIcons.Images(8)
-        Me.SortByEncryptionToolStripMenuItem.Image = Me.BackupTreeIcons.Images(9)
-        Me.SortByTypeToolStripMenuItem.Image = Me.BackupTreeIcons.Images(6)
-        Me.SortByStatusToolStripMenuItem.Image = Me.BackupTreeIcons.Images(1)
-        Me.ReloadProfilesToolStripMenuItem.Image = Me.BackupTreeIcons.Images(19)
+        Me.AddNewProfileToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.RunProfile)
+        Me.SortByEncryptionToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Active)
+        Me.SortByFrequencyToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.YearMonthDay)
+        Me.SortByEncryptionToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Encripted)
+        Me.SortByTypeToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.TimedProfile)
+        Me.SortByStatusToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Active)
+        Me.ReloadProfilesToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Reload)
     End Sub
 
 #End Region
@@ -250,10 +250,10 @@ Public Class BackupTreeView
 
                 If Subs._BackupProfiles.GetProfile(node.Text)._ProfileEnabled Then
                     Me.EnableDisableToolStripMenuItem.Text = "Disable"
-                    Me.EnableDisableToolStripMenuItem.Image = Me.BackupTreeIcons.Images(16)
+                    Me.EnableDisableToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.DisableProfile)
                 Else
                     Me.EnableDisableToolStripMenuItem.Text = "Enable"
-                    Me.EnableDisableToolStripMenuItem.Image = Me.BackupTreeIcons.Images(15)
+                    Me.EnableDisableToolStripMenuItem.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.EnableProfile)
                 End If
 
                 ' Restore is greyed out for any profile whose backup type name contains "Sync".
@@ -314,7 +314,7 @@ Public Class BackupTreeView
                 Dim Profile As ProfilesManagement.Profiles.BackupProfileExposed = Subs._BackupProfiles.GetProfile(e.Node.Text)
                 If Profile._ProfileOK Then
                     Me.Information.Text = getLine(spc + "Source: " + Profile._SourceFolder) + vbCrLf + getLine(spc + "Destination: " + Profile._DestinationFolder)
-                    Me.InformationIcon.Image = Me.BackupTreeIcons.Images(10)
+                    Me.InformationIcon.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Profile_OK)
                 Else
                     Me.Information.Text = spc + "Health Problem: " + Profile.GetProfileProblem.ToString
                     If Profile.GetProfileProblem = ProfilesManagement.Enumerations.ProfileHealth.ProfileDateTimeConflict Then
@@ -323,7 +323,7 @@ Public Class BackupTreeView
                         ' "Other.bak" after the second. Fewer separators throw IndexOutOfRange.
                         Me.Information.Text = Me.Information.Text + vbCrLf + spc + "With Profile: " + Profile._ProfileTimeConflict.Split("|"c)(1).Trim.Split(":"c)(1)
                     End If
-                    Me.InformationIcon.Image = Me.BackupTreeIcons.Images(12)
+                    Me.InformationIcon.Image = Me.BackupTreeIcons.Images(ProfilesManagement.Enumerations.ProfileIcons.Profile_Broken)
                 End If
             End If
             Me.Information.Refresh()

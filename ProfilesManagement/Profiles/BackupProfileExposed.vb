@@ -73,8 +73,8 @@ Public Class BackupProfileExposed
     End Property
     Public ReadOnly Property IsProfileHealthy() As Boolean
         Get
-            ' Health codes of 1 or below count as healthy. Codes of 2 and up are problems.
-            If Me.GetProfileFilePathHealth <= 1 And Me._Schedule.IsScheduleHealthy <= 1 Then
+            ' Health codes up to Good count as healthy. Codes from Bad up are problems.
+            If Me.GetProfileFilePathHealth <= Enumerations.ProfileHealth.Good And Me._Schedule.IsScheduleHealthy <= Enumerations.ProfileHealth.Good Then
                 Return True
             Else
                 Return False
@@ -93,19 +93,19 @@ Public Class BackupProfileExposed
             Else
                 ' A schedule problem is reported before any path problem. A time conflict is only
                 ' reported when both the schedule and the paths are Good.
-                If Me._Schedule.IsScheduleHealthy >= 2 Then
+                If Me._Schedule.IsScheduleHealthy >= Enumerations.ProfileHealth.Bad Then
 
                     Return Me._Schedule.IsScheduleHealthy
 
                 Else
                     Dim Temp As Enumerations.ProfileHealth = Me.GetProfileFilePathHealth
 
-                    If Temp >= 2 Then
+                    If Temp >= Enumerations.ProfileHealth.Bad Then
 
                         Return Temp
 
                     Else
-                        ' Neither part is Good, yet neither code is 2 or more, so there is no
+                        ' Neither part is Good, yet neither code is Bad or more, so there is no
                         ' specific problem to report.
                         Return Enumerations.ProfileHealth.FailToLoadOrComputeProfile
                     End If

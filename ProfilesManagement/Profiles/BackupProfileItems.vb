@@ -131,8 +131,9 @@ Public Class BackupProfileItems
         For Each Profile As BackupProfileExposed In Me.GetAllEnabledProfiles
             ' The countdown in minutes is the hashtable key. Two active profiles due in the same
             ' minute would make Add throw; Add keeps clashing profiles out of the active list.
-            ArrayToOrganize.Add(Profile._Schedule.GetProfileCountDown, Profile)
-            ArrayToOrder.Add(Profile._Schedule.GetProfileCountDown)
+            Dim CountDown As Integer = Profile._Schedule.GetProfileCountDown
+            ArrayToOrganize.Add(CountDown, Profile)
+            ArrayToOrder.Add(CountDown)
         Next
 
         'sort all active profiles by scheduled time
@@ -176,7 +177,8 @@ Public Class BackupProfileItems
             For Each oEntry As BackupProfileExposed In GetAllEnabledProfiles
                 ' Profiles held already may have come to share a countdown since they were added;
                 ' the first is kept, as the clash is not the checked profile's.
-                If Not ArrayToOrganize.ContainsKey(oEntry._Schedule.GetProfileCountDown) Then ArrayToOrganize.Add(oEntry._Schedule.GetProfileCountDown, oEntry)
+                Dim CountDown As Integer = oEntry._Schedule.GetProfileCountDown
+                If Not ArrayToOrganize.ContainsKey(CountDown) Then ArrayToOrganize.Add(CountDown, oEntry)
 
             Next
 
